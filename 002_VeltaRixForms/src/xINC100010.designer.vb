@@ -2,7 +2,7 @@ Imports DevExpress.XtraBars
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class xINC100010
-    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+    Inherits NASA.CONSOFT.WinForms.eBookGeneralRibbonForm
 
     'Form reemplaza a Dispose para limpiar la lista de componentes.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraEditors
-Imports LORVAVEX.MINETRA.WinForms
+Imports NASA.CONSOFT.WinForms
 Imports GarreVel.EntityObjects
 Imports GarreVel.BusinessLayer
 Imports System.IO
@@ -482,7 +482,7 @@ Public Class xINC100010
                     Me.Cursor = Cursors.WaitCursor
                     ' The project picker's Id goes into the text only on OK with a non-null
                     ' ProjectInfo.
-                    Using projectFrm As New LORVAVEX.MINETRA.WinForms.Prilaza_Net.Forms.xCNC120011
+                    Using projectFrm As New NASA.CONSOFT.WinForms.Prilaza_Net.Forms.xCNC120011
                         With projectFrm
                             If .ShowDialog() = DialogResult.OK Then
                                 If Not .ProjectInfo Is Nothing Then
@@ -526,7 +526,7 @@ Public Class xINC100010
                     Me.Cursor = Cursors.WaitCursor
                     ' Same picker as the Zalbeno field, but the Id fills the project field that
                     ' Valida checks for non-XML origins.
-                    Using projectFrm As New LORVAVEX.MINETRA.WinForms.Prilaza_Net.Forms.xCNC120011
+                    Using projectFrm As New NASA.CONSOFT.WinForms.Prilaza_Net.Forms.xCNC120011
                         With projectFrm
                             If .ShowDialog() = DialogResult.OK Then
                                 If Not .ProjectInfo Is Nothing Then

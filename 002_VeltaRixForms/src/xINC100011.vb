@@ -1,7 +1,7 @@
-Imports LORVAVEX.MINETRA
+Imports NASA.CONSOFT
 Public Class xINC100011
 
-    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+    Inherits NASA.CONSOFT.WinForms.eBookGeneralRibbonForm
 
     '/*----------------------------------------------------------------------------
     '/* Fields

@@ -1,5 +1,5 @@
-Imports LORVAVEX.PROCNASA.BackgroundTask
-Imports LORVAVEX.PROCNASA.Controls
+Imports NASA.PROCNASA.BackgroundTask
+Imports NASA.PROCNASA.Controls
 Imports System.Threading
 Public Class xINC240010
 

@@ -1,11 +1,11 @@
 Imports DevExpress.XtraBars
 Imports System.Threading
-Imports LORVAVEX.MINETRA.WinForms
-Imports LORVAVEX.PROCNASA
-Imports LORVAVEX.PROCNASA.BackgroundTask
+Imports NASA.CONSOFT.WinForms
+Imports NASA.PROCNASA
+Imports NASA.PROCNASA.BackgroundTask
 Imports GarreVel.BusinessLayer
 Imports GarreVel.EntityObjects
-Imports LORVAVEX.PROCNASA.GLOBAL
+Imports NASA.PROCNASA.GLOBAL
 Imports System.IO
 
 ''' <summary>

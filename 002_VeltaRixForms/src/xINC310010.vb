@@ -3,11 +3,11 @@ Imports DevExpress.XtraBars
 Imports DevExpress.XtraEditors.Controls
 Imports GarreVel.BusinessLayer
 Imports GarreVel.EntityObjects
-Imports LORVAVEX.MINETRA.WinForms
-Imports LORVAVEX.MINETRA.WinForms.Common.Classes
-Imports LORVAVEX.PROCNASA
-Imports LORVAVEX.PROCNASA.BackgroundTask
-Imports LORVAVEX.PROCNASA.Controls
+Imports NASA.CONSOFT.WinForms
+Imports NASA.CONSOFT.WinForms.Common.Classes
+Imports NASA.PROCNASA
+Imports NASA.PROCNASA.BackgroundTask
+Imports NASA.PROCNASA.Controls
 
 Public Class xINC310010
 #Region "Declaraciones"

@@ -2,11 +2,11 @@ Imports MinetraCore.v5._1._0._29.DataLayer.DAOSql.AdoNetDAO
 Imports MinetraLogic.v5._1._0._29.DataLayer
 Imports MinetraCore.v5._1._0._29
 Imports MinetraLogic.v5._1._0._29
-Imports LORVAVEX.EVRERA.DataAccess
+Imports NASA.PROCNASA.DataAccess
 
 Namespace BusinessLayer
     Partial Public Class CLS_PRILAZAVeltaRixBAL
-        Inherits LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_AssemblyStructure
+        Inherits NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.CLS_AssemblyStructure
 
         ''' <summary>
         ''' Runs every setup step in a fixed order: catalog updates, table structures with their
@@ -44,7 +44,7 @@ Namespace BusinessLayer
                 '********** PROCREA ******************
                 Dim oMyCat As New Hashtable
 
-                DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(New Windows.Forms.Form, GetType(LORVAVEX.MINETRA.CoreFoundation.WaitForm1), True, True, False)
+                DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(New Windows.Forms.Form, GetType(NASA.CONSOFT.CoreFoundation.WaitForm1), True, True, False)
                 DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("VeltaRix Tablas Fijas con Registros.")
 
                 ' Each table below follows the same pattern: create the structure, then call
@@ -245,7 +245,7 @@ Namespace BusinessLayer
                     If oScript.Trim <> String.Empty Then
                         ' One call per batch on the system connection. If a batch throws, the
                         ' remaining batches and all later steps do not run.
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -264,7 +264,7 @@ Namespace BusinessLayer
 
                 For Each oScript In oListMigraXML
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
                 '************ FIJOS *********************************************
@@ -303,7 +303,7 @@ Namespace BusinessLayer
                 oScripDropSql1 = SplitGO(My.Resources.Resources.sp_Drop_Store_Procedures1, oScripDropSql1)
                 For Each oScript In oScripDropSql1
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -312,7 +312,7 @@ Namespace BusinessLayer
                 oScripDropSql2 = SplitGO(My.Resources.Resources.sp_Drop_Store_Procedures2, oScripDropSql2)
                 For Each oScript In oScripDropSql2
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -330,7 +330,7 @@ Namespace BusinessLayer
 
                 For Each oScript In oListScriptSql1
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -341,7 +341,7 @@ Namespace BusinessLayer
 
                 For Each oScript In oListScriptSql2
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -352,7 +352,7 @@ Namespace BusinessLayer
 
                 For Each oScript In oListScriptSql3
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -363,7 +363,7 @@ Namespace BusinessLayer
 
                 For Each oScript In oListScriptSql4
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -374,7 +374,7 @@ Namespace BusinessLayer
 
                 For Each oScript In oListScriptSql5
                     If oScript.Trim <> String.Empty Then
-                        SqlHelper.ExecuteNonQuery(oScript, LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
+                        SqlHelper.ExecuteNonQuery(oScript, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     End If
                 Next
 
@@ -467,7 +467,7 @@ Namespace BusinessLayer
         Private Sub CreaMenuRibbon()
             Dim oInsert As Boolean = False
 
-            Dim oRibbonBAL As New LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration
+            Dim oRibbonBAL As New NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration
             Dim dtConfig As DataTable = oRibbonBAL.GetSimpleTable()
             Dim dtTest As Array = dtConfig.Select("ProgramCode = 'Zalbeno'")
 
@@ -492,8 +492,8 @@ Namespace BusinessLayer
             Dim oListMenuChildItem As New List(Of String)
             Dim oPapaOur As Integer
 
-            Dim Myribboninfo As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo 'Entidades
-            Dim Myribbonbal As New LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration  'Bussines
+            Dim Myribboninfo As NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo 'Entidades
+            Dim Myribbonbal As New NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration  'Bussines
             Dim oDataTableOur As DataTable
 
             ' This read is outside the Try, so its exceptions reach the caller instead of the
@@ -506,7 +506,7 @@ Namespace BusinessLayer
                 If dtTest.Length <= 0 Then
 
                     Dim oNew As Integer
-                    Myribboninfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    Myribboninfo = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
                     With Myribboninfo
                         .Descripcion = "Recursos Humanos"
                         .ParentId = 0
@@ -517,7 +517,7 @@ Namespace BusinessLayer
                     ' The returned id becomes the ParentId of both groups below.
                     oNew = Myribbonbal.InsertParent(Myribboninfo)
 
-                    Myribboninfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    Myribboninfo = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
                     With Myribboninfo
                         .Descripcion = "Administracion de Personal"
                         .ParentId = oNew
@@ -538,7 +538,7 @@ Namespace BusinessLayer
                     ' missing one leaves Select empty, and GetValue(0) throws. The section then
                     ' ends at the message box, and the rows inserted before it stay.
                     For Each itmChild In oListMenuChildItem
-                        Myribboninfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                        Myribboninfo = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
                         ' The option text goes inside single quotes in the filter, so it must not
                         ' contain a single quote.
@@ -560,7 +560,7 @@ Namespace BusinessLayer
                         Myribbonbal.InsertChild(Myribboninfo)
                     Next
 
-                    Myribboninfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    Myribboninfo = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
                     With Myribboninfo
                         .Descripcion = "Contratos"
                         .ParentId = oNew
@@ -581,7 +581,7 @@ Namespace BusinessLayer
 
                     oDataTableOur = Myribbonbal.GetOptionMenu()
                     For Each itmChild In oListMenuChildItem
-                        Myribboninfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                        Myribboninfo = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
                         Dim oRow As DataRow = oDataTableOur.Select(String.Format("Opcion = '{0}'", itmChild)).GetValue(0)
                         Dim oOption As Integer = oRow.Item(0)

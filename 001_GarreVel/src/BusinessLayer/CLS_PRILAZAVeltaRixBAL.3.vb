@@ -2,17 +2,17 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports MinetraCore.DataLayer
 Imports MinetraCore.FixedValues
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook
+Imports NASA.CONSOFT.CoreFoundation.eBook
 
-Imports LORVAVEX.MINETRA.CoreFoundation.CoreFoundation
-Imports LORVAVEX.MINETRA.CoreFoundation.CoreFoundation.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.CoreFoundation.EntityObjects
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.CoreFoundation
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataAccessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
-Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
+Imports NASA.CONSOFT.CoreFoundation.CoreFoundation
+Imports NASA.CONSOFT.CoreFoundation.CoreFoundation.BusinessLayer
+Imports NASA.CONSOFT.CoreFoundation.CoreFoundation.EntityObjects
+Imports NASA.CONSOFT.CoreFoundation.eBook.CoreFoundation
+Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
+Imports NASA.CONSOFT.CoreFoundation.eBook.DataAccessLayer
+Imports NASA.CONSOFT.CoreFoundation.eBook.EntityObjects
+Imports NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer
+Imports NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects
 
 Namespace BusinessLayer
 Partial Public Class CLS_PRILAZAVeltaRixBAL

@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
-Imports LORVAVEX.PROCNASA.DataAccess
-Imports LORVAVEX.PROCNASA.GLOBAL
+Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
+Imports NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer
+Imports NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects
+Imports NASA.PROCNASA.DataAccess
+Imports NASA.PROCNASA.GLOBAL
 
 Namespace BusinessLayer
 
@@ -23,7 +23,7 @@ Namespace BusinessLayer
                 Dim select2 As Array = table2.Select("Description = 'Utilerias' and ProgramCode = 'Zalbeno'")
 
                 If select2.Length <= 0 Then
-                    Dim parent As New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    Dim parent As New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
                     With parent
                         .Descripcion = "Fiscales"
@@ -35,7 +35,7 @@ Namespace BusinessLayer
 
                     parentId = controller.InsertParent(parent)
 
-                    parent = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    parent = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
                     With parent
                         .Descripcion = "Interfaces SAT"
@@ -57,14 +57,14 @@ Namespace BusinessLayer
 
                     Dim table_menu As DataTable
 
-                    Dim child As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    Dim child As NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
                     Dim description As String
                     Dim menu_option_id As Integer
 
                     table_menu = controller.GetOptionMenu()
 
                     For Each row_name As String In row_names
-                        child = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                        child = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
                         ' Select(...)(0) throws when an option name is missing from the menu
                         ' table. The loop then stops, and the remaining options are not added.
                         row = table_menu.Select(String.Format("Opcion = '{0}'", row_name))(0)

@@ -1,9 +1,9 @@
 Imports System.Drawing.Imaging
-Imports LORVAVEX.PROCNASA.BusinessLayer
+Imports NASA.PROCNASA.BusinessLayer
 
 Namespace BusinessLayer
 Partial Public Class CLS_PRILAZAVeltaRixBAL
-    Inherits Global.LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_AssemblyStructure
+    Inherits Global.NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.CLS_AssemblyStructure
 
     ''' <summary>
     ''' Builds the whole VeltaRix menu tree. Each CreateMenuItem call returns an integer, and
@@ -14,15 +14,15 @@ Partial Public Class CLS_PRILAZAVeltaRixBAL
     ''' same code used in the lookup at the start.
     ''' </summary>
     Private Sub VerifyInvertMenu()
-        Dim oParamEntity As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo = Nothing
-        Dim objMenuBussinessLayer As LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_MENU
+        Dim oParamEntity As NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo = Nothing
+        Dim objMenuBussinessLayer As NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer.CLS_MENU
 
-        Dim lstMenu As Generic.List(Of LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo)
-        Dim BoardBusinessLayer As LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
-        Dim ReportBook As LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book
-        Dim ReportSubSet As LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
-        Dim BookConfigBusinessLayer As LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_IntegradorConfigBAL
-        Dim BookConfigEntity As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_IntegradorConfigInfo
+        Dim lstMenu As Generic.List(Of NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo)
+        Dim BoardBusinessLayer As NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
+        Dim ReportBook As NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.CLS_Book
+        Dim ReportSubSet As NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
+        Dim BookConfigBusinessLayer As NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_IntegradorConfigBAL
+        Dim BookConfigEntity As NASA.CONSOFT.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_IntegradorConfigInfo
 
 
         ' Every EXE option below gets an argument string made of this constant, a space and a
@@ -31,13 +31,13 @@ Partial Public Class CLS_PRILAZAVeltaRixBAL
         ' the argument.
         Const ExtraInfo As String = "&USR &PASS" 'Username and Pass Parameter
 
-        oParamEntity = New Global.LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo
+        oParamEntity = New Global.NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_MenuInfo
         oParamEntity.ProgramCode = "VeltaRix"
         ' The lookup filters on the same program code and on parent 0, which is the value MenuId
         ' passes below for the top-level entries.
         oParamEntity.ParentId = 0
 
-        objMenuBussinessLayer = New Global.LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_MENU
+        objMenuBussinessLayer = New Global.NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer.CLS_MENU
 
         ' This list is read before any entry is created, so it reflects the menu as stored before
         ' this run.
@@ -46,10 +46,10 @@ Partial Public Class CLS_PRILAZAVeltaRixBAL
 
         ' BoardBusinessLayer supplies the ids for the REPORTE options, and ReportBook supplies the
         ' ids for the BOOK options.
-        BoardBusinessLayer = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
-        ReportBook = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book
-        ReportSubSet = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
-        BookConfigBusinessLayer = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_IntegradorConfigBAL
+        BoardBusinessLayer = New NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
+        ReportBook = New NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.CLS_Book
+        ReportSubSet = New NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet
+        BookConfigBusinessLayer = New NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_IntegradorConfigBAL
 
         BookConfigEntity = BookConfigBusinessLayer.GetEntityObject("eIntegradorEmployee")
 

@@ -1,11 +1,11 @@
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook
-Imports LORVAVEX.MINETRA.CoreFoundation
+Imports NASA.CONSOFT.CoreFoundation.eBook
+Imports NASA.CONSOFT.CoreFoundation
 Imports GarreVel.BusinessLayer
 Imports MinetraLogic.StructureCode
-Imports LORVAVEX.PROCNASA.DataAccess
-Imports LORVAVEX.PROCNASA.GLOBAL
-Imports LORVAVEX.PROCNASA.Clases
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports NASA.PROCNASA.DataAccess
+Imports NASA.PROCNASA.GLOBAL
+Imports NASA.PROCNASA.Clases
+Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
 Imports DevExpress.XtraSplashScreen
 Imports System.Windows.Forms
 

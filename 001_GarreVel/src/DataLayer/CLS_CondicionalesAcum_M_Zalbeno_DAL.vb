@@ -86,7 +86,7 @@ Public Class CLS_CondicionalesAcum_M_Zalbeno_DAL
                     hFields.Add(New CLS_FieldValues("Condicional", .Condicional, FieldType.StringType))
                 End With
                 'retorna el Numero de movimiento
-                Return NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(BookName, hFields, Nothing,
+                Return NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(BookName, hFields, Nothing, EntityObject.Id,
                                                                                      [GLOBAL].CONFIG.SystemConnectionString)
             Else
                 Throw New Exception("No recibí el parámetro de condcional acumulador mensual.")

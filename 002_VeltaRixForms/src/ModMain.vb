@@ -1,0 +1,38 @@
+Imports NASA.PROCNASA
+
+''' <summary>
+''' Start of VeltaRix.exe. The platform's menus run "VeltaRix.exe &amp;USR &amp;PASS &lt;screen code&gt;", with the
+''' user and password of the session in place of &amp;USR and &amp;PASS.
+''' </summary>
+Public Module ModMain
+
+    Public Function Main(ByVal args As String()) As Integer
+        Application.EnableVisualStyles()
+        Application.SetCompatibleTextRenderingDefault(False)
+        If args.Length < 3 Then
+            MessageBox.Show("Uso: VeltaRix.exe <usuario> <contraseña> <código de pantalla> [argumentos]", "VeltaRix")
+            Return 1
+        End If
+
+        [GLOBAL].gUsuario.Login = args(0)
+        Dim Pantalla As Form = GetScreen(args(2), args.Skip(3).ToArray())
+        If Pantalla Is Nothing Then
+            MessageBox.Show(String.Format("No existe una pantalla para el código {0}.", args(2)), "VeltaRix")
+            Return 2
+        End If
+        Application.Run(Pantalla)
+        Return 0
+    End Function
+
+    ''' <summary>The screen that a menu code (or, for the screens that no menu names, the form name) opens; Nothing for an unknown code.</summary>
+    Public Function GetScreen(ByVal Codigo As String, ByVal Argumentos As String()) As Form
+        Select Case Codigo.Trim.ToUpper
+            Case "AAA"
+                Return New xINC100010
+            Case "XINC100011"
+                Return New xINC100011
+        End Select
+        Return Nothing
+    End Function
+
+End Module

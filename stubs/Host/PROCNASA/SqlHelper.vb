@@ -63,18 +63,14 @@ Namespace NASA.PROCNASA.DataAccess
             Return If(answer Is Nothing, 0, answer.Rows.Count)
         End Function
 
-        Public Shared Function ExecuteScalar(sql As String, connectionString As String) As Object
-            Dim answer = Record("Scalar", sql)
-            Return If(answer Is Nothing OrElse answer.Rows.Count = 0, Nothing, answer.Rows(0)(0))
+        ''' <summary>A statement whose values go as parameters.</summary>
+        Public Shared Function ExecuteNonQuery(sql As String, parameters As Hashtable, connectionString As String) As Integer
+            Dim answer = Record("NonQuery", sql, parameters)
+            Return If(answer Is Nothing, 0, answer.Rows.Count)
         End Function
 
         Public Shared Function GetTableFromStoredProcedure(procedure As String, parameters As Hashtable, connectionString As String, Optional timeout As Integer = 0) As DataTable
             Return If(Record("Procedure", procedure, parameters), New DataTable)
-        End Function
-
-        Public Shared Function ExecuteStoredProcedure(procedure As String, parameters As Hashtable, connectionString As String, Optional timeout As Integer = 0) As Integer
-            Dim answer = Record("Procedure", procedure, parameters)
-            Return If(answer Is Nothing, 0, answer.Rows.Count)
         End Function
 
         Public Shared Function TableExists(tableName As String, connectionString As String) As Boolean

@@ -46,6 +46,19 @@ Namespace NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
     End Class
 
     Public Class CLS_Template
+        Public Sub New()
+        End Sub
+
+        ''' <summary>The template of an installed book.</summary>
+        Public Sub New(bookName As String)
+            Dim book = CLS_Book.Books.FirstOrDefault(Function(b) String.Equals(b.BookInfo.Name, bookName, StringComparison.OrdinalIgnoreCase))
+            If book Is Nothing OrElse book.Template Is Nothing Then Throw New Exception(String.Format("No existe el libro {0}.", bookName))
+            Id = book.Template.Id
+            Description = book.Template.Description
+            Version = book.Template.Version
+            Fields = book.Template.Fields
+        End Sub
+
         Public Property Id As Integer
         Public Property Description As String
         Public Property Version As String

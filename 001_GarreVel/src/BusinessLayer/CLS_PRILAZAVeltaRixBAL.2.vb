@@ -464,7 +464,7 @@ Namespace BusinessLayer
         ''' Adds the ribbon sections only when the configuration table has no row with ProgramCode
         ''' 'Zalbeno'. A single such row skips all seven sections.
         ''' </summary>
-        Private Sub CreaMenuRibbon()
+        Friend Sub VerifyInvertRibbon()
             Dim oInsert As Boolean = False
 
             Dim oRibbonBAL As New NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration

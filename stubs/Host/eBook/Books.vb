@@ -9,6 +9,45 @@ Namespace NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
     ''' <summary>A module that installs books in the platform.</summary>
     Public MustInherit Class CLS_AssemblyStructure
         Public MustOverride Function GetDefaultBookStruct() As List(Of CLS_BookStructure)
+
+        ''' <summary>
+        ''' Installs the module's books: those of GetDefaultBookStruct that the platform does not
+        ''' know yet join its books, and the tables of each are created (recorded by the SQL Server
+        ''' stand-in). Returns 1.
+        ''' </summary>
+        Public Overridable Function ExecuteAssemblyBookStructure() As Integer
+            For Each oBook In GetDefaultBookStruct()
+                Dim oInfo = CLS_Book.Find(oBook.BookInfo.Name)
+                If oInfo Is Nothing Then
+                    CLS_Book.Register(oBook)
+                    oInfo = oBook.BookInfo
+                End If
+                NASA.PROCNASA.DataAccess.SqlHelper.RecordBook("InstallBook", oInfo.Name,
+                    New Hashtable From {{"Id", oInfo.Id}, {"HeaderTableName", oInfo.HeaderTableName}, {"DetailTableName", oInfo.DetailTableName}})
+            Next
+            Return 1
+        End Function
+
+        Public Overridable Function GetAssemblyName() As String
+            Return [GetType]().Assembly.GetName().Name
+        End Function
+
+        Public Overridable Function GetAssemblyDescription() As String
+            Return String.Empty
+        End Function
+
+        Public Overridable Function GetAssemblyIcon() As Image
+            Return Nothing
+        End Function
+
+        Public Overridable Function GetAssemblyUrl() As String
+            Return String.Empty
+        End Function
+
+        ''' <summary>The platform's own background image for the module: none.</summary>
+        Public Overridable Function InstallBackgroundImage() As Boolean
+            Return False
+        End Function
     End Class
 
     Public Class CLS_BookInfo

@@ -87,6 +87,21 @@ Namespace NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer
             Return Functions.GetHeaderTableName(bookName, ConnectionString)
         End Function
 
+        ''' <summary>Gives a book a fixed id (nothing changes when no book has that name).</summary>
+        Public Sub ChangeBookId(bookName As String, newId As Integer)
+            Dim book = CLS_Book.Find(bookName)
+            If book IsNot Nothing Then book.Id = newId
+            SqlHelper.RecordBook("ChangeBookId", bookName, New Hashtable From {{"Id", newId}})
+        End Sub
+
+        ''' <summary>Gives a book's header table the platform's name for its id again: dbENC and the id.</summary>
+        Public Sub RestoreBookHeaderTableName(bookName As String, id As Integer)
+            Dim tableName = String.Format("dbENC{0}", id)
+            Dim book = CLS_Book.Find(bookName)
+            If book IsNot Nothing Then book.HeaderTableName = tableName
+            SqlHelper.RecordBook("RestoreBookHeaderTableName", bookName, New Hashtable From {{"Id", id}, {"HeaderTableName", tableName}})
+        End Sub
+
         Public Function GetBookIdbyTableName(tableName As String) As Integer
             Dim book = CLS_Book.FindByTable(tableName)
             Return If(book Is Nothing, 0, book.Id)

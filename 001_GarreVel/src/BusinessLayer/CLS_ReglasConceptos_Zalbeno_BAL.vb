@@ -217,7 +217,7 @@ Namespace BusinessLayer
         End Sub
 
 
-        Private Function GetData() As DataSet
+        Friend Function GetData() As DataSet
 
             Dim fileName As String = "ReglasConceptosZalbeno.xls"
             ' The working file sits in the process's current directory, so it replaces any file of

@@ -71,5 +71,24 @@ Namespace My.Resources
                 Return ResourceManager.GetString("Acum_Mensual_Migracion_Zalbeno_ConceptosSAT", resourceCulture)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[].
+        '''</summary>
+        Friend ReadOnly Property ReglasConceptosZalbeno() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("ReglasConceptosZalbeno", resourceCulture)
+                Return CType(obj, Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to .
+        '''</summary>
+        Friend ReadOnly Property FolderCatalogueSAT() As String
+            Get
+                Return ResourceManager.GetString("FolderCatalogueSAT", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -39,6 +39,29 @@ Namespace NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
         Public Property DefaultValue As String
         Public Property SectionType As Char
         Public Property ActualizaChecka As Boolean
+        Public Property TemplateId As Integer
+        Public Property HelpId As Integer
+
+        ''' <summary>The fields of the template TemplateId with this field's name and section, as copies.</summary>
+        Public Shared Function FindBy(field As CLS_Template_Fields) As CLS_Template_Field_Collection
+            Dim found As New CLS_Template_Field_Collection()
+            For Each book In CLS_Book.Books.Where(Function(b) b.Template IsNot Nothing AndAlso b.Template.Id = field.TemplateId)
+                For Each stored In book.Template.Fields.Where(Function(f) f.SectionType = field.SectionType AndAlso String.Equals(f.FieldName, field.FieldName, StringComparison.OrdinalIgnoreCase))
+                    Dim copy = DirectCast(stored.MemberwiseClone(), CLS_Template_Fields)
+                    copy.TemplateId = book.Template.Id
+                    found.Add(copy)
+                Next
+            Next
+            Return found
+        End Function
+
+        ''' <summary>Stores this field in place of the one of its template with the same name and section.</summary>
+        Public Sub Save()
+            For Each book In CLS_Book.Books.Where(Function(b) b.Template IsNot Nothing AndAlso b.Template.Id = TemplateId)
+                Dim i = book.Template.Fields.FindIndex(Function(f) f.SectionType = SectionType AndAlso String.Equals(f.FieldName, FieldName, StringComparison.OrdinalIgnoreCase))
+                If i >= 0 Then book.Template.Fields(i) = Me
+            Next
+        End Sub
     End Class
 
     Public Class CLS_Template_Field_Collection
@@ -120,6 +143,15 @@ Namespace NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
 
         Public Shared Function Find(bookName As String) As CLS_BookInfo
             Return Books.Select(Function(b) b.BookInfo).FirstOrDefault(Function(b) String.Equals(b.Name, bookName, StringComparison.OrdinalIgnoreCase))
+        End Function
+
+        Public Function GetId(bookName As String) As Integer
+            Dim book = Find(bookName)
+            Return If(book Is Nothing, 0, book.Id)
+        End Function
+
+        Public Function GetBook(bookName As String) As CLS_BookInfo
+            Return Find(bookName)
         End Function
 
         Public Shared Function FindByTable(tableName As String) As CLS_BookInfo

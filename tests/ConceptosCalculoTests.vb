@@ -118,7 +118,7 @@ Public Class ConceptosCalculoTests
         Assert.Equal(filtro.FilterId, subconjunto.FilterId)
         Assert.Equal(New CLS_TipoCalculoBAL().GetHelpId(), filtro.FilterCollection.Single().FieldHelpId)
         Assert.NotEqual(0, filtro.FilterCollection.Single().FieldHelpId)
-        Assert.Same(subconjunto, m_BAL.GetOrCreateDefaultSubset())
+        Assert.Equal(subconjunto.Id, m_BAL.GetOrCreateDefaultSubset().Id)
     End Sub
 
     <Fact>

@@ -50,8 +50,10 @@ Namespace DevExpress.XtraSplashScreen
 
     ''' <summary>
     ''' Shows one wait form at a time. Default is the manager of the form shown by ShowForm, Nothing
-    ''' when none is shown. The form is shown modeless, so nothing waits for it; where no form can be
-    ''' shown (no display) the manager still keeps the description.
+    ''' when none is shown. The form is shown modeless, so nothing waits for it, and it paints itself
+    ''' at once on each change, since the thread that shows it goes on working (DevExpress gives it a
+    ''' thread of its own); where no form can be shown (no display) the manager still keeps the
+    ''' description.
     ''' </summary>
     Public Class SplashScreenManager
 
@@ -107,6 +109,7 @@ Namespace DevExpress.XtraSplashScreen
                 If TypeOf m_Form Is XtraWaitForm.WaitForm AndAlso m_Description <> "" Then DirectCast(m_Form, XtraWaitForm.WaitForm).SetDescription(m_Description)
                 If Not m_Form.Visible Then m_Form.Show()
                 m_Form.Refresh()
+                Application.DoEvents()
             Catch ex As Exception
                 ' No display: the manager goes on without a visible form.
             End Try
@@ -123,6 +126,7 @@ Namespace DevExpress.XtraSplashScreen
                 End If
                 If TypeOf form Is XtraWaitForm.WaitForm Then DirectCast(form, XtraWaitForm.WaitForm).SetDescription(m_Description)
                 form.Refresh()
+                Application.DoEvents()
             Catch ex As Exception
             End Try
         End Sub

@@ -22,27 +22,13 @@ Public Class ConfiguracionTests
         Directory.Delete(m_Salida, True)
     End Sub
 
-    Private Sub ConPantalla(ByVal codigo As String, ByVal accion As Action(Of Form))
-        Pantalla.Ejecuta(Sub()
-                             Dim forma = ModMain.GetScreen(codigo, New String() {})
-                             Try
-                                 forma.Show()
-                                 Pantalla.Procesa()
-                                 accion(forma)
-                             Finally
-                                 forma.Close()
-                                 forma.Dispose()
-                             End Try
-                         End Sub)
-    End Sub
-
     Private Shared Function Guardados() As List(Of SqlCall)
         Return SqlHelper.Calls.Where(Function(c) c.Kind = "InsertinBook" OrElse c.Kind = "UpdateinBook").ToList()
     End Function
 
     <Fact>
     Public Sub AAA_OpensTheConfigurationScreenWithItsOriginsAndDefaults()
-        ConPantalla("AAA", Sub(f)
+        Pantalla.Abre("AAA", Sub(f)
                                Dim forma = DirectCast(f, xINC100010)
                                Assert.True(forma.Visible)
                                Assert.Equal({"XML", "AUDITANET", "GUARDATA", "RECIBONET"}, forma.ComboBoxEditOrigin.Properties.Items.Cast(Of Object).Select(Function(i) i.ToString()))
@@ -59,7 +45,7 @@ Public Class ConfiguracionTests
 
     <Fact>
     Public Sub Save_RefusesAnEmptyOriginAndAMissingInputFolder()
-        ConPantalla("AAA", Sub(f)
+        Pantalla.Abre("AAA", Sub(f)
                                Dim forma = DirectCast(f, xINC100010)
                                forma.BarButtonItemSave.PerformClick()
                                Pantalla.Procesa()
@@ -77,7 +63,7 @@ Public Class ConfiguracionTests
 
     <Fact>
     Public Sub Save_XmlWithExistingFoldersHandsTheValuesOnToTheBook()
-        ConPantalla("AAA", Sub(f)
+        Pantalla.Abre("AAA", Sub(f)
                                Dim forma = DirectCast(f, xINC100010)
                                forma.ComboBoxEditOrigin.SelectedIndex = 0
                                forma.ButtonEditIn.Text = m_Entrada
@@ -107,7 +93,7 @@ Public Class ConfiguracionTests
         guardada.Rows.Add(5, "XML", "CATALOGOSAT", 0, m_Entrada, m_Salida, 0, 0, Now.Year, "DETALLE")
         SqlHelper.Answers("FROM dbInvertConfig") = guardada
 
-        ConPantalla("AAA", Sub(f)
+        Pantalla.Abre("AAA", Sub(f)
                                Dim forma = DirectCast(f, xINC100010)
                                Assert.Equal("XML", forma.ComboBoxEditOrigin.Text)
                                Assert.Equal(1, forma.RadioGroupTypeImport.SelectedIndex)
@@ -128,7 +114,7 @@ Public Class ConfiguracionTests
         satelites.Rows.Add("auditanet")
         SqlHelper.Answers("FROM gMaestra") = satelites
 
-        ConPantalla("xINC100011", Sub(f)
+        Pantalla.Abre("xINC100011", Sub(f)
                                       Dim forma = DirectCast(f, xINC100011)
                                       forma.ComboBoxEditOrigin.SelectedIndex = 1
                                       forma.TextEditProyect.Text = "3"

@@ -37,6 +37,21 @@ Public NotInheritable Class Pantalla
         If fallo IsNot Nothing Then Throw New Exception(fallo.Message, fallo)
     End Sub
 
+    ''' <summary>Opens the screen of the code as the start does, runs the action on it and closes it.</summary>
+    Public Shared Sub Abre(ByVal codigo As String, ByVal accion As Action(Of Form), ParamArray argumentos As String())
+        Ejecuta(Sub()
+                    Dim forma = VeltaRix.Forms.ModMain.GetScreen(codigo, argumentos)
+                    Try
+                        forma.Show()
+                        Procesa()
+                        accion(forma)
+                    Finally
+                        forma.Close()
+                        forma.Dispose()
+                    End Try
+                End Sub)
+    End Sub
+
     ''' <summary>Lets the screen handle its pending events.</summary>
     Public Shared Sub Procesa(Optional ByVal milisegundos As Integer = 200)
         Dim fin = DateTime.Now.AddMilliseconds(milisegundos)

@@ -31,6 +31,18 @@ Public Module ModMain
                 Return New xINC100010
             Case "XINC100011"
                 Return New xINC100011
+            Case "AAQ"
+                Return New xINC270010
+            Case "AAU"
+                Return New xINC310010
+            Case "AAP"
+                Return New xINC250010
+            Case "AAK"
+                Return New xINC190010
+            Case "AAM"
+                Return New xINC210010
+            Case "XINC240010"
+                Return New xINC240010 With {.RFC = Argumentos(0), .Proceso = Argumentos(1), .Clave = Argumentos(2)}
         End Select
         Return Nothing
     End Function

@@ -305,4 +305,10 @@ Namespace DevExpress.Data
         Descending
     End Enum
 
+    ''' <summary>Bound: the column shows a field of the rows; Boolean: the view asks CustomUnboundColumnData for a check.</summary>
+    Public Enum UnboundColumnType
+        Bound
+        [Boolean]
+    End Enum
+
 End Namespace

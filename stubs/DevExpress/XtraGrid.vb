@@ -275,6 +275,8 @@ Namespace DevExpress.XtraGrid.Columns
         Public Property VisibleIndex As Integer = -1
         Public Property Width As Integer = 75
         Public Property ColumnEdit As RepositoryItem
+        ''' <summary>A column not bound to a field takes its values from the view's CustomUnboundColumnData.</summary>
+        Public Property UnboundType As UnboundColumnType = UnboundColumnType.Bound
 
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public ReadOnly Property DisplayFormat As New FormatInfo
@@ -335,6 +337,28 @@ End Namespace
 
 Namespace DevExpress.XtraGrid.Views.Base
 
+    ''' <summary>Asks for (IsGetData) or hands on (IsSetData) the Value of an unbound column's cell in Row.</summary>
+    Public Class CustomColumnDataEventArgs
+        Inherits EventArgs
+
+        Friend Sub New(column As GridColumn, row As Object, isGetData As Boolean, value As Object)
+            Me.Column = column
+            Me.Row = row
+            Me.IsGetData = isGetData
+            Me.Value = value
+        End Sub
+
+        Public ReadOnly Property Column As GridColumn
+        Public ReadOnly Property Row As Object
+        Public ReadOnly Property IsGetData As Boolean
+        Public ReadOnly Property IsSetData As Boolean
+            Get
+                Return Not IsGetData
+            End Get
+        End Property
+        Public Property Value As Object
+    End Class
+
     Public MustInherit Class BaseView
         Inherits Component
         Implements ISupportInitialize
@@ -380,6 +404,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         Private m_Footer As Label
 
         Friend Event FocusedRowMoved As EventHandler
+        Public Event CustomUnboundColumnData(sender As Object, e As CustomColumnDataEventArgs)
 
         Public Sub New()
             Columns.Added = Sub(c) c.ViewOwner = Me
@@ -444,6 +469,12 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Public Function GetRowCellValue(rowHandle As Integer, column As GridColumn) As Object
             If column Is Nothing Then Return Nothing
+            If column.UnboundType <> UnboundColumnType.Bound Then
+                If Not IsValidRowHandle(rowHandle) Then Return Nothing
+                Dim e As New CustomColumnDataEventArgs(column, GetRow(rowHandle), True, Nothing)
+                RaiseEvent CustomUnboundColumnData(Me, e)
+                Return e.Value
+            End If
             Return GetRowCellValue(rowHandle, column.FieldName)
         End Function
 
@@ -454,6 +485,12 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         ''' <summary>Writes the value into the row's field; an invalid handle or column is ignored.</summary>
         Public Sub SetRowCellValue(rowHandle As Integer, column As GridColumn, value As Object)
+            If column IsNot Nothing AndAlso column.UnboundType <> UnboundColumnType.Bound Then
+                If Not IsValidRowHandle(rowHandle) Then Return
+                RaiseEvent CustomUnboundColumnData(Me, New CustomColumnDataEventArgs(column, GetRow(rowHandle), False, value))
+                If m_Grid IsNot Nothing Then m_Grid.Invalidate()
+                Return
+            End If
             Dim row As DataRow = GetDataRow(rowHandle)
             If row Is Nothing OrElse column Is Nothing OrElse Not row.Table.Columns.Contains(column.FieldName) Then Return
             row(column.FieldName) = If(value, DBNull.Value)
@@ -557,6 +594,10 @@ Namespace DevExpress.XtraGrid.Views.Base
             AddHandler m_Grid.CurrentCellChanged, AddressOf GridCurrentCellChanged
             AddHandler m_Grid.DataBindingComplete, Sub(s, e) ShowFocusedRow()
             AddHandler m_Grid.DataError, Sub(s, e) e.ThrowException = False
+            ' An unbound (check) column: its cells ask the view, and a click is handed on at once.
+            AddHandler m_Grid.CellValueNeeded, Sub(s, e) e.Value = GetRowCellValue(e.RowIndex, TryCast(m_Grid.Columns(e.ColumnIndex).Tag, GridColumn))
+            AddHandler m_Grid.CellValuePushed, Sub(s, e) SetRowCellValue(e.RowIndex, TryCast(m_Grid.Columns(e.ColumnIndex).Tag, GridColumn), e.Value)
+            AddHandler m_Grid.CurrentCellDirtyStateChanged, Sub(s, e) If TypeOf m_Grid.CurrentCell Is DataGridViewCheckBoxCell Then m_Grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
             m_Host.Controls.Add(m_Grid)
             m_Host.Controls.Add(m_Footer)
             BuildGridColumns()
@@ -569,7 +610,13 @@ Namespace DevExpress.XtraGrid.Views.Base
             m_Grid.ReadOnly = Not OptionsBehavior.Editable
             m_Grid.AutoSizeColumnsMode = If(ColumnAutoWidth, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.DisplayedCells)
             m_Grid.Columns.Clear()
+            m_Grid.VirtualMode = Columns.Any(Function(c) c.UnboundType <> UnboundColumnType.Bound)
             For Each col As GridColumn In VisibleColumns
+                If col.UnboundType = UnboundColumnType.Boolean Then
+                    m_Grid.Columns.Add(New DataGridViewCheckBoxColumn() With {.Name = col.Name, .HeaderText = col.Caption, .Tag = col, .Width = col.Width,
+                                                                              .AutoSizeMode = DataGridViewAutoSizeColumnMode.None})
+                    Continue For
+                End If
                 m_Grid.Columns.Add(New DataGridViewTextBoxColumn() With {
                     .Name = If(String.IsNullOrEmpty(col.Name), col.FieldName, col.Name), .HeaderText = col.GetCaption(),
                     .DataPropertyName = col.FieldName, .Tag = col, .MinimumWidth = 20,

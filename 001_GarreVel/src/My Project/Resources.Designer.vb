@@ -71,5 +71,67 @@ Namespace My.Resources
                 Return ResourceManager.GetString("Acum_Mensual_Migracion_Zalbeno_ConceptosSAT", resourceCulture)
             End Get
         End Property
+        '''<summary>
+        '''  Looks up a localized string similar to the yearly payroll figures query (total, ISR, workers).
+        '''</summary>
+        Friend ReadOnly Property CifrasAnualesNomina() As String
+            Get
+                Return ResourceManager.GetString("CifrasAnualesNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the payroll concept totals query.
+        '''</summary>
+        Friend ReadOnly Property ConceptosNomina() As String
+            Get
+                Return ResourceManager.GetString("ConceptosNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the SAT key totals query.
+        '''</summary>
+        Friend ReadOnly Property ConceptosSat() As String
+            Get
+                Return ResourceManager.GetString("ConceptosSat", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the SAT key breakdown query of the Visor SAT.
+        '''</summary>
+        Friend ReadOnly Property DetalleVisorNomina() As String
+            Get
+                Return ResourceManager.GetString("DetalleVisorNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the imported payroll lines query.
+        '''</summary>
+        Friend ReadOnly Property LineasNomina() As String
+            Get
+                Return ResourceManager.GetString("LineasNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the employment subsidy query.
+        '''</summary>
+        Friend ReadOnly Property SubsidioEmpleo() As String
+            Get
+                Return ResourceManager.GetString("SubsidioEmpleo", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the Visor SAT control figures batch.
+        '''</summary>
+        Friend ReadOnly Property VisorSatNomina() As String
+            Get
+                Return ResourceManager.GetString("VisorSatNomina", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

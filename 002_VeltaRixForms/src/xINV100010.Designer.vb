@@ -35,7 +35,7 @@ Partial Class xINV100010
         Me.LabelUUID.Name = "LabelUUID"
         Me.LabelUUID.Padding = New System.Windows.Forms.Padding(6, 0, 0, 0)
         Me.LabelUUID.Size = New System.Drawing.Size(784, 28)
-        Me.LabelUUID.TabIndex = 0
+        Me.LabelUUID.TabIndex = 2
         Me.LabelUUID.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TextBoxXml
@@ -56,7 +56,7 @@ Partial Class xINV100010
         Me.PanelBotones.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.PanelBotones.Name = "PanelBotones"
         Me.PanelBotones.Size = New System.Drawing.Size(784, 40)
-        Me.PanelBotones.TabIndex = 2
+        Me.PanelBotones.TabIndex = 0
         '
         'ButtonCerrar
         '

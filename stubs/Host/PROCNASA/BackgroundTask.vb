@@ -44,15 +44,20 @@ Namespace NASA.PROCNASA.BackgroundTask
             End Get
         End Property
 
-        ''' <summary>Starts the work on its thread; a new run is not cancelled.</summary>
+        ''' <summary>Starts the work on its thread, which does not keep the program alive; a new run is not cancelled.</summary>
         Public Sub RunMethod(t As Thread)
             m_Cancelado = False
             _ThreadToRun = t
+            t.IsBackground = True
             t.Start()
         End Sub
 
-        ''' <summary>Raises GralCallBack on the callback's thread and waits for the handler.</summary>
+        ''' <summary>
+        ''' Raises GralCallBack on the callback's thread and waits for the handler. Work ended with the
+        ''' program (its screen closed, the thread aborted) reports nothing.
+        ''' </summary>
         Public Sub FireEvent(info As CLS_BackgroundResponseInfo)
+            If (Thread.CurrentThread.ThreadState And ThreadState.AbortRequested) <> 0 Then Return
             Dim args As New CLS_BackgroundResponse(info)
             If m_Context Is Nothing OrElse Thread.CurrentThread Is m_Hilo Then
                 RaiseEvent GralCallBack(Me, args)

@@ -22,8 +22,9 @@ Namespace NASA.PROCNASA.Controls
             m_Owner = owner
         End Sub
 
-        ''' <summary>Shows the notice centred on the screen with the caption and description.</summary>
+        ''' <summary>Shows the notice centred on the screen with the caption and description; not once the screen is closed.</summary>
         Public Sub Show(caption As String, description As String)
+            If m_Owner.IsDisposed Then Return
             If m_Form Is Nothing OrElse m_Form.IsDisposed Then m_Form = New WaitForm() With {.StartPosition = FormStartPosition.Manual}
             m_Form.SetCaption(caption)
             m_Form.SetDescription(description)

@@ -139,6 +139,8 @@ Public Class ReportesNominaTests
                            End Sub)
         Dim catalogo = Consulta("AS DescripcionSat")
         Assert.Equal(RFC, catalogo.Parameters("@RFC"))
+        Assert.Contains("P.TipoPercepcion AS ClaveSAT", catalogo.Text)
+        Assert.DoesNotContain("{", catalogo.Text)
         Assert.Equal(New Date(2024, 12, 31), catalogo.Parameters("@Hasta"))
         Dim archivo = Directory.GetFiles(Path.GetTempPath(), "GridControlNomina_*.xlsx").Except(antes).Single()
         Dim hoja = NASA.PROCNASA.BusinessLayer.CLS_Excel.GetExcelData(archivo).Tables(0)
@@ -148,6 +150,15 @@ Public Class ReportesNominaTests
                       "P|001|P01|Sueldo|0|8000", "P|001|P02|Sueldo extra|0|1000"}, textos.Take(4))
         Assert.Equal(7, textos.Count)
         Assert.Equal(1, Mensajes().Count)
+    End Sub
+
+    <Fact>
+    Public Sub AAP_AFailedQueryShowsItsError()
+        Pantalla.Abre("AAP", Sub(f)
+                                 DirectCast(f, xINC250010).BarButtonItemVerify.PerformClick()
+                                 Espera(Function() Mensajes().Count = 1)
+                             End Sub)
+        Assert.StartsWith("CLS_ReporteNominaBAL.GetImportCatalog: ", Mensajes().Single())
     End Sub
 
     <Fact>

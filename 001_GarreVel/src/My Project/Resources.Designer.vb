@@ -71,5 +71,50 @@ Namespace My.Resources
                 Return ResourceManager.GetString("Acum_Mensual_Migracion_Zalbeno_ConceptosSAT", resourceCulture)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that moves the staged payroll receipts into the imported ones.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_IMPORTNOMINAMAX() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_IMPORTNOMINAMAX", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that imports the staged accumulated payroll, matching workers by RFC.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_IMPORTACUMULADOSNOMINA() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_IMPORTACUMULADOSNOMINA", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that imports the staged accumulated payroll, matching workers by key.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_IMPORTACUMULADOSNOMINASINRFC() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_IMPORTACUMULADOSNOMINASINRFC", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that cancels the staged accumulated payroll.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_CANCELTRABACUM() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_CANCELTRABACUM", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that prepares the staged accumulated payroll to replace the imported one.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_VALIDAREVERTACUM() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_VALIDAREVERTACUM", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

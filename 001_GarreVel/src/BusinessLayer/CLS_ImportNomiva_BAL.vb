@@ -351,7 +351,7 @@ Namespace BusinessLayer
 
                             Dim newrowXml = NominaXml.Data.NewRow
 
-                            newrowXml("IdReciboNomina") = Importstdr.Fol_Act
+                            newrowXml("IdReciboNomina") = newrow("NUM_DOC")
                             newrowXml("EmisorRFC") = Cfd3_3.Emisor.Rfc
                             newrowXml("UUID") = dsxml.Tables("TimbreFiscalDigital").Rows(0)("UUID").ToString
                             newrowXml("XmlSat") = dtFiles.Rows(i)("XML")

@@ -1,6 +1,7 @@
 Imports GarreVel.BusinessLayer
 Imports NASA.PROCNASA.BackgroundTask
 Imports NASA.PROCNASA.DataAccess
+Imports VeltaRix.Forms
 
 ''' <summary>The payroll imports: XML receipts from a folder and the accumulated payroll from a sheet.</summary>
 Public Class ImportacionNominaTests
@@ -219,6 +220,17 @@ Public Class ImportacionNominaTests
         Dim creadas = SqlHelper.Calls.Where(Function(c) c.Kind = "NonQuery" AndAlso c.Text.StartsWith("CREATE PROCEDURE")).Select(Function(c) c.Text.Split({" ", vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)(2))
         Assert.Equal({"dbo.usp_RPT_IMPORTNOMINAMAX", "dbo.usp_RPT_IMPORTACUMULADOSNOMINA", "dbo.usp_RPT_IMPORTACUMULADOSNOMINASINRFC", "dbo.usp_RPT_VALIDAREVERTACUM", "dbo.usp_RPT_CANCELTRABACUM"}, creadas)
         Assert.Equal(5, SqlHelper.Calls.Where(Function(c) c.Kind = "NonQuery" AndAlso c.Text.Contains("DROP PROCEDURE")).Count())
+    End Sub
+
+    <Fact>
+    Public Sub AAC_EmptiesTheTablesOfThePayrollImports()
+        Assert.True(ModMain.EjecutaProceso("AAC"))
+
+        Dim vaciado = SqlHelper.Calls.Single(Function(c) c.Kind = "NonQuery").Text
+        For Each Tabla In {"dbReciboNomina", "dbReciboNominaINV", "dbNominaXmlINV", "dbLogsErrorNomina", "dbTrabAcumuladosNomina"}
+            Assert.Contains($"TRUNCATE TABLE [{Tabla}];", vaciado)
+        Next
+        Assert.False(ModMain.EjecutaProceso("ZZZ"))
     End Sub
 
 End Class

@@ -15,6 +15,7 @@ Public Module ModMain
         End If
 
         [GLOBAL].gUsuario.Login = args(0)
+        If EjecutaProceso(args(2)) Then Return 0
         Dim Pantalla As Form = GetScreen(args(2), args.Skip(3).ToArray())
         If Pantalla Is Nothing Then
             MessageBox.Show(String.Format("No existe una pantalla para el código {0}.", args(2)), "VeltaRix")
@@ -22,6 +23,17 @@ Public Module ModMain
         End If
         Application.Run(Pantalla)
         Return 0
+    End Function
+
+    ''' <summary>Runs the module's process that a menu code with no screen names; False for any other code.</summary>
+    Public Function EjecutaProceso(ByVal Codigo As String) As Boolean
+        Select Case Codigo.Trim.ToUpper
+            Case "AAC"
+                Dim ImportNomina As New GarreVel.BusinessLayer.CLS_ImportNomiva_BAL
+                ImportNomina.LimpiaTablas()
+                Return True
+        End Select
+        Return False
     End Function
 
     ''' <summary>The screen that a menu code (or, for the screens that no menu names, the form name) opens; Nothing for an unknown code.</summary>

@@ -61,20 +61,12 @@ Namespace DataLayer
 
         ''' <summary>Removes the staged receipts (with their rows) whose UUID was already imported.</summary>
         Public Sub ValidaReciboUNICO()
-            Try
-                BorraRecibos(String.Format("EXISTS (SELECT 1 FROM {0} I WHERE I.UUID = R.UUID)", CLS_ReciboNomina_BAL.HeaderTableNameINV))
-            Catch ex As Exception
-                Throw New Exception(String.Format("CLS_ImportINomina_DAL.ValidaReciboUNICO: {0}", ex.Message))
-            End Try
+            BorraRecibos("ValidaReciboUNICO", String.Format("EXISTS (SELECT 1 FROM {0} I WHERE I.UUID = R.UUID)", CLS_ReciboNomina_BAL.HeaderTableNameINV))
         End Sub
 
         ''' <summary>Removes the staged receipts (with their rows) whose UUID an earlier staged receipt has.</summary>
         Public Sub DropDuplicates()
-            Try
-                BorraRecibos(String.Format("EXISTS (SELECT 1 FROM {0} P WHERE P.UUID = R.UUID AND P.NUM_DOC < R.NUM_DOC)", CLS_ReciboNomina_BAL.HeaderTableName))
-            Catch ex As Exception
-                Throw New Exception(String.Format("CLS_ImportINomina_DAL.DropDuplicates: {0}", ex.Message))
-            End Try
+            BorraRecibos("DropDuplicates", String.Format("EXISTS (SELECT 1 FROM {0} P WHERE P.UUID = R.UUID AND P.NUM_DOC < R.NUM_DOC)", CLS_ReciboNomina_BAL.HeaderTableName))
         End Sub
 
         ''' <summary>Adds the TIPO column to the monthly accumulated book's table when it lacks it.</summary>
@@ -198,18 +190,22 @@ Namespace DataLayer
             End Try
         End Sub
 
-        ''' <summary>Deletes the staged receipts R that meet the condition, with their complements, details and XML.</summary>
-        Private Shared Sub BorraRecibos(ByVal Condicion As String)
-            Dim Recibos As String = String.Format("SELECT R.NUM_DOC FROM {0} R WHERE {1}", CLS_ReciboNomina_BAL.HeaderTableName, Condicion)
-            Dim Complementos As String = String.Format("SELECT NUM_DOC FROM {0} WHERE IdReciboNomina IN ({1})", CLS_ComplementoNomina_BAL.HeaderTableName, Recibos)
-            Dim sql As New StringBuilder
-            For Each Tabla In TablasDetalle
-                sql.AppendFormat("DELETE FROM {0} WHERE IdComplementoNomina IN ({1}); ", Tabla, Complementos)
-            Next
-            sql.AppendFormat("DELETE FROM {0} WHERE IdReciboNomina IN ({1}); ", CLS_ComplementoNomina_BAL.HeaderTableName, Recibos)
-            sql.AppendFormat("DELETE FROM {0} WHERE IdReciboNomina IN ({1}); ", CLS_NominaXmlInvert_BAL.HeaderTableName, Recibos)
-            sql.AppendFormat("DELETE R FROM {0} R WHERE {1};", CLS_ReciboNomina_BAL.HeaderTableName, Condicion)
-            SqlHelper.ExecuteNonQuery(sql.ToString(), CONFIG.SystemConnectionString)
+        ''' <summary>Deletes the staged receipts R that meet the condition, with their complements, details and XML; errors name the calling method.</summary>
+        Private Shared Sub BorraRecibos(ByVal Metodo As String, ByVal Condicion As String)
+            Try
+                Dim Recibos As String = String.Format("SELECT R.NUM_DOC FROM {0} R WHERE {1}", CLS_ReciboNomina_BAL.HeaderTableName, Condicion)
+                Dim Complementos As String = String.Format("SELECT NUM_DOC FROM {0} WHERE IdReciboNomina IN ({1})", CLS_ComplementoNomina_BAL.HeaderTableName, Recibos)
+                Dim sql As New StringBuilder
+                For Each Tabla In TablasDetalle
+                    sql.AppendFormat("DELETE FROM {0} WHERE IdComplementoNomina IN ({1}); ", Tabla, Complementos)
+                Next
+                sql.AppendFormat("DELETE FROM {0} WHERE IdReciboNomina IN ({1}); ", CLS_ComplementoNomina_BAL.HeaderTableName, Recibos)
+                sql.AppendFormat("DELETE FROM {0} WHERE IdReciboNomina IN ({1}); ", CLS_NominaXmlInvert_BAL.HeaderTableName, Recibos)
+                sql.AppendFormat("DELETE R FROM {0} R WHERE {1};", CLS_ReciboNomina_BAL.HeaderTableName, Condicion)
+                SqlHelper.ExecuteNonQuery(sql.ToString(), CONFIG.SystemConnectionString)
+            Catch ex As Exception
+                Throw New Exception(String.Format("CLS_ImportINomina_DAL.{0}: {1}", Metodo, ex.Message))
+            End Try
         End Sub
 
         ''' <summary>Runs a script batch by batch (batches end at a line holding GO); errors name the calling method.</summary>

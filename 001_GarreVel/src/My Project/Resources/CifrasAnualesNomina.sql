@@ -6,6 +6,6 @@ FROM (SELECT ISNULL(SUM(CASE WHEN L.TipoMovimiento = 'P' THEN L.ImporteExento + 
       FROM ({LineasNomina}
       ) L) T
 CROSS JOIN (SELECT COUNT(DISTINCT R.ReceptorRFC) AS NumTrab
-            FROM {ReciboNomina} R
-            INNER JOIN {ComplementoNomina} C ON C.IdReciboNomina = R.NUM_DOC
+            FROM {ReciboNominaINV} R
+            INNER JOIN {ComplementoNominaINV} C ON C.IdReciboNomina = R.NUM_DOC
             WHERE R.EmisorRFC = @RFC AND CONVERT(DATE, C.FechaPago) BETWEEN @Desde AND @Hasta) W

@@ -6,19 +6,19 @@
 SELECT 'P' AS TipoMovimiento, P.TipoPercepcion AS ClaveSAT, P.Clave AS ClaveNomina, P.Concepto AS DescripcionNomina,
        CONVERT(DATE, C.FechaPago) AS FechaPago,
        CONVERT(DECIMAL(18, 2), P.ImporteExento) AS ImporteExento, CONVERT(DECIMAL(18, 2), P.ImporteGravado) AS ImporteGravado
-FROM {ReciboNomina} R
-INNER JOIN {ComplementoNomina} C ON C.IdReciboNomina = R.NUM_DOC
-INNER JOIN {PercepcionesNomina} P ON P.IdComplementoNomina = C.NUM_DOC
+FROM {ReciboNominaINV} R
+INNER JOIN {ComplementoNominaINV} C ON C.IdReciboNomina = R.NUM_DOC
+INNER JOIN {PercepcionesNominaINV} P ON P.IdComplementoNomina = C.NUM_DOC
 WHERE R.EmisorRFC = @RFC AND CONVERT(DATE, C.FechaPago) BETWEEN @Desde AND @Hasta
 UNION ALL
 SELECT 'D', D.TipoDeduccion, D.Clave, D.Concepto, CONVERT(DATE, C.FechaPago), 0, CONVERT(DECIMAL(18, 2), D.Importe)
-FROM {ReciboNomina} R
-INNER JOIN {ComplementoNomina} C ON C.IdReciboNomina = R.NUM_DOC
-INNER JOIN {DeduccionesNomina} D ON D.IdComplementoNomina = C.NUM_DOC
+FROM {ReciboNominaINV} R
+INNER JOIN {ComplementoNominaINV} C ON C.IdReciboNomina = R.NUM_DOC
+INNER JOIN {DeduccionesNominaINV} D ON D.IdComplementoNomina = C.NUM_DOC
 WHERE R.EmisorRFC = @RFC AND CONVERT(DATE, C.FechaPago) BETWEEN @Desde AND @Hasta
 UNION ALL
 SELECT 'O', O.TipoOtroPago, O.Clave, O.Concepto, CONVERT(DATE, C.FechaPago), CONVERT(DECIMAL(18, 2), O.Importe), 0
-FROM {ReciboNomina} R
-INNER JOIN {ComplementoNomina} C ON C.IdReciboNomina = R.NUM_DOC
-INNER JOIN {OtrosPagosNomina} O ON O.IdComplementoNomina = C.NUM_DOC
+FROM {ReciboNominaINV} R
+INNER JOIN {ComplementoNominaINV} C ON C.IdReciboNomina = R.NUM_DOC
+INNER JOIN {OtrosPagosNominaINV} O ON O.IdComplementoNomina = C.NUM_DOC
 WHERE R.EmisorRFC = @RFC AND CONVERT(DATE, C.FechaPago) BETWEEN @Desde AND @Hasta

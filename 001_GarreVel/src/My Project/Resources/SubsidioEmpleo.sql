@@ -5,8 +5,8 @@ SELECT YEAR(CONVERT(DATE, C.FechaPago)) AS Ejercicio, MONTH(CONVERT(DATE, C.Fech
        CONVERT(DATE, C.FechaPago) AS FechaPago, R.EmisorRFC AS RFCEmisor, R.ReceptorRFC AS RFCReceptor,
        C.NumEmpleado, C.TipoRegimen, O.Concepto AS Descripcion,
        CONVERT(DECIMAL(18, 2), O.Importe) AS MontosPe, CONVERT(DECIMAL(18, 2), R.Total) AS Importe, R.UUID
-FROM {ReciboNomina} R
-INNER JOIN {ComplementoNomina} C ON C.IdReciboNomina = R.NUM_DOC
-INNER JOIN {OtrosPagosNomina} O ON O.IdComplementoNomina = C.NUM_DOC
+FROM {ReciboNominaINV} R
+INNER JOIN {ComplementoNominaINV} C ON C.IdReciboNomina = R.NUM_DOC
+INNER JOIN {OtrosPagosNominaINV} O ON O.IdComplementoNomina = C.NUM_DOC
 WHERE R.EmisorRFC = @RFC AND YEAR(CONVERT(DATE, C.FechaPago)) = @Anio AND O.TipoOtroPago = '002'
 ORDER BY FechaPago, C.NumEmpleado

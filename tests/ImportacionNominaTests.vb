@@ -53,7 +53,7 @@ Public Class ImportacionNominaTests
         Return dt
     End Function
 
-    Private Shared Function Recibo(ByVal uuid As String, ByVal empleado As String, Optional ByVal tipo As String = "N", Optional ByVal emisor As String = "EMPRESA SA") As String
+    Friend Shared Function Recibo(ByVal uuid As String, ByVal empleado As String, Optional ByVal tipo As String = "N", Optional ByVal emisor As String = "EMPRESA SA") As String
         Return $"<?xml version=""1.0"" encoding=""utf-8""?>
 <cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""N"" Folio=""{empleado}"" Fecha=""2023-01-15T10:00:00"" SubTotal=""1000"" Descuento=""100"" Total=""900"" Moneda=""MXN"" TipoDeComprobante=""{tipo}"" MetodoPago=""PUE"" LugarExpedicion=""01000"">
   <cfdi:Emisor Rfc=""EMP010101AAA"" Nombre=""{emisor}"" RegimenFiscal=""601""/>

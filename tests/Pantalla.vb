@@ -52,6 +52,15 @@ Public NotInheritable Class Pantalla
                 End Sub)
     End Sub
 
+    ''' <summary>Lets the screen work (its background query included) until the condition holds.</summary>
+    Public Shared Sub Espera(ByVal condicion As Func(Of Boolean))
+        Dim fin = DateTime.Now.AddSeconds(20)
+        Do Until condicion() OrElse DateTime.Now > fin
+            Procesa(50)
+        Loop
+        Assert.True(condicion(), "La pantalla no terminó su consulta.")
+    End Sub
+
     ''' <summary>Lets the screen handle its pending events.</summary>
     Public Shared Sub Procesa(Optional ByVal milisegundos As Integer = 200)
         Dim fin = DateTime.Now.AddMilliseconds(milisegundos)

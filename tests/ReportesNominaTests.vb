@@ -38,15 +38,6 @@ Public Class ReportesNominaTests
                      {2024, 2, "2024-02-15", RFC, "BBBB800101BBB", "8", "02", "Subsidio", 80, 3900, "UUID-2"})
     End Function
 
-    ''' <summary>Lets the screen work (its background query included) until the condition holds.</summary>
-    Private Shared Sub Espera(ByVal condicion As Func(Of Boolean))
-        Dim fin = DateTime.Now.AddSeconds(20)
-        Do Until condicion() OrElse DateTime.Now > fin
-            Pantalla.Procesa(50)
-        Loop
-        Assert.True(condicion(), "La pantalla no terminó su consulta.")
-    End Sub
-
     Private Shared Function Consulta(ByVal fragmento As String) As SqlCall
         Return SqlHelper.Calls.Last(Function(c) c.Text IsNot Nothing AndAlso c.Text.Contains(fragmento))
     End Function
@@ -69,7 +60,7 @@ Public Class ReportesNominaTests
                                Assert.Equal({"E01 - Empresa Uno", "E02 - Empresa Dos"}, Items(forma.ComboBoxEditBusiness))
                                forma.ComboBoxEditYear.Text = "2024"
                                forma.BarButtonItemConsultar.PerformClick()
-                               Espera(Function() forma.GridViewSubsidio.RowCount = 2)
+                               Pantalla.Espera(Function() forma.GridViewSubsidio.RowCount = 2)
                            End Sub)
         Assert.Equal("ana", Consulta("dbPERFILES_USUARIO").Parameters("@Login"))
         Assert.Equal("E01", Consulta("FROM dbENC102 WHERE").Parameters("@Clave"))
@@ -89,7 +80,7 @@ Public Class ReportesNominaTests
                                Assert.Equal("E02", Consulta("FROM dbENC102 WHERE").Parameters("@Clave"))
                                Assert.Equal({"2022"}, Items(forma.ComboBoxEditYear))
                                forma.BarButtonItem1.PerformClick()
-                               Espera(Function() Mensajes().Contains("Información terminada"))
+                               Pantalla.Espera(Function() Mensajes().Contains("Información terminada"))
                            End Sub)
         Dim visor = Consulta("DELETE FROM")
         Assert.Equal("NonQuery", visor.Kind)
@@ -106,7 +97,7 @@ Public Class ReportesNominaTests
                                Dim forma = DirectCast(f, xINC210010)
                                forma.ComboBoxEditYear.SelectedIndex = 1
                                forma.BarButtonItemVerificar.PerformClick()
-                               Espera(Function() forma.TextEditNumTrab.Text = "3")
+                               Pantalla.Espera(Function() forma.TextEditNumTrab.Text = "3")
                                Assert.Equal(1500.5D, CDec(forma.TextEditTotal.Text))
                                Assert.Equal(1500.5D, CDec(forma.TextEditTotal1.Text))
                                Assert.Equal(200.25D, CDec(forma.TextEditIRS.Text))
@@ -132,8 +123,8 @@ Public Class ReportesNominaTests
                                Pantalla.Procesa()
                                Assert.Equal({"No hay registro para exportar"}, Mensajes())
                                forma.BarButtonItemVerify.PerformClick()
-                               Espera(Function() forma.GridViewNomina.RowCount = 2)
-                               Espera(Function() forma.GridViewDetalleNomina.RowCount = 2)
+                               Pantalla.Espera(Function() forma.GridViewNomina.RowCount = 2)
+                               Pantalla.Espera(Function() forma.GridViewDetalleNomina.RowCount = 2)
                                forma.BarButtonItemExportExcelDetail.PerformClick()
                                Pantalla.Procesa()
                            End Sub)
@@ -156,7 +147,7 @@ Public Class ReportesNominaTests
     Public Sub AAP_AFailedQueryShowsItsError()
         Pantalla.Abre("AAP", Sub(f)
                                  DirectCast(f, xINC250010).BarButtonItemVerify.PerformClick()
-                                 Espera(Function() Mensajes().Count = 1)
+                                 Pantalla.Espera(Function() Mensajes().Count = 1)
                              End Sub)
         Assert.StartsWith("CLS_ReporteNominaBAL.GetImportCatalog: ", Mensajes().Single())
     End Sub
@@ -172,7 +163,7 @@ Public Class ReportesNominaTests
                                forma.DateEditStart.EditValue = New Date(2024, 3, 1)
                                forma.DateEditFin.EditValue = New Date(2024, 3, 31)
                                forma.BarButtonItemConsultar.PerformClick()
-                               Espera(Function() forma.GridViewReporte.RowCount = 1)
+                               Pantalla.Espera(Function() forma.GridViewReporte.RowCount = 1)
                                Assert.Equal(4, forma.GridViewReporte.Columns.Count)
                            End Sub)
         Dim reporte = Consulta("AS DescripcionSat")
@@ -187,7 +178,7 @@ Public Class ReportesNominaTests
         SqlHelper.Answers("AS DESCRIPCION") = Tabla({"TIPO", "CLAVESAT", "DESCRIPCION", "EXENTO", "GRAVADO", "IMPORTE"}, {"P", "001", "Sueldo", 0, 8000, 8000})
         Pantalla.Abre("xINC240010", Sub(f)
                                       Dim forma = DirectCast(f, xINC240010)
-                                      Espera(Function() forma.GridView1.RowCount = 1)
+                                      Pantalla.Espera(Function() forma.GridView1.RowCount = 1)
                                   End Sub, RFC, "2024", "1")
         Dim detalle = Consulta("AS DESCRIPCION")
         Assert.Equal(RFC, detalle.Parameters("@RFC"))
@@ -195,7 +186,7 @@ Public Class ReportesNominaTests
         Assert.Equal(1, detalle.Parameters("@Clave"))
 
         SqlHelper.Answers.Remove("AS DESCRIPCION")
-        Pantalla.Abre("xINC240010", Sub(f) Espera(Function() f.IsDisposed OrElse Not f.Visible), RFC, "2024", "5")
+        Pantalla.Abre("xINC240010", Sub(f) Pantalla.Espera(Function() f.IsDisposed OrElse Not f.Visible), RFC, "2024", "5")
     End Sub
 
     <Fact>
@@ -208,7 +199,7 @@ Public Class ReportesNominaTests
                                Pantalla.Procesa()
                                Assert.Equal({"No hay registro para exportar"}, Mensajes())
                                forma.BarButtonItemConsultar.PerformClick()
-                               Espera(Function() forma.GridViewSubsidio.RowCount = 2)
+                               Pantalla.Espera(Function() forma.GridViewSubsidio.RowCount = 2)
                                forma.BarButtonItemExportarExcel.PerformClick()
                                Pantalla.Procesa()
                            End Sub)
@@ -230,7 +221,7 @@ Public Class ReportesNominaTests
         Pantalla.Abre("AAQ", Sub(f)
                                Dim forma = DirectCast(f, xINC270010)
                                forma.BarButtonItemConsultar.PerformClick()
-                               Espera(Function() forma.GridViewSubsidio.RowCount = 2)
+                               Pantalla.Espera(Function() forma.GridViewSubsidio.RowCount = 2)
                                Dim marca = forma.GridViewSubsidio.Columns.ColumnByFieldName("CheckMarkSelection")
                                forma.BarButtonItemVerxml.PerformClick()
                                forma.GridViewSubsidio.SetRowCellValue(0, marca, True)

@@ -85,38 +85,33 @@ Public Class InstalacionTests
 
     <Fact>
     Public Sub PrilazaInvert_RunsItsStepsInOneUnitOfWorkAndRollsBackAtTheFirstThatNeedsSqlServer()
-        Dim salida As New StringWriter()
-        Dim consola = Console.Out
-        Dim resultado As Integer
-        Console.SetOut(salida)
-        Try
-            Pantalla.Ejecuta(Sub()
-                                 Dim cultura = Thread.CurrentThread.CurrentCulture
-                                 Thread.CurrentThread.CurrentCulture = New CultureInfo("es-MX")
-                                 Try
-                                     resultado = ModMain.Instala()
-                                 Finally
-                                     Thread.CurrentThread.CurrentCulture = cultura
-                                     SplashScreenManager.CloseForm()
-                                 End Try
-                             End Sub)
-        Finally
-            Console.SetOut(consola)
-        End Try
+        Dim fallo As Exception = Nothing
+        Pantalla.Ejecuta(Sub()
+                             ' The platform's culture: the concept rules read today's date as dd/MM/yyyy.
+                             Dim cultura = Thread.CurrentThread.CurrentCulture
+                             Thread.CurrentThread.CurrentCulture = New CultureInfo("es-MX")
+                             Try
+                                 ModMain.EjecutaProceso("PRILAZA_INVERT")
+                             Catch ex As Exception
+                                 fallo = ex
+                             Finally
+                                 Thread.CurrentThread.CurrentCulture = cultura
+                                 SplashScreenManager.CloseForm()
+                             End Try
+                         End Sub)
 
-        Assert.Equal(3, resultado)
+        Assert.StartsWith("CLS_PRILAZAZalbenoBAL.ExecuteAssemblyBookStructure: CLS_PRILAZAZalbenoBAL.InsertProcessDefault: -- dbCATRESPALDOS -- SaveCatalogoFijo.Save dbCATRESPALDOS: ", fallo.Message)
+        Assert.Equal({"BEGIN TRANSACTION", "ROLLBACK TRANSACTION"}, Llamadas("Transaction").Select(Function(c) c.Text))
         Assert.Equal("BEGIN TRANSACTION", SqlHelper.Calls.First().Text)
         Assert.Equal("ROLLBACK TRANSACTION", SqlHelper.Calls.Last().Text)
-        Assert.Equal(2, Llamadas("Transaction").Count)
         ' The steps in their order, up to the first catalogue that is loaded through SqlClient.
         Dim pasos = SqlHelper.Calls.Select(Function(c) c.Kind & ":" & c.Text).ToList()
         Dim orden = {pasos.FindIndex(Function(p) p.StartsWith("InstallBook:")), pasos.IndexOf("ChangeBookId:Meses"), pasos.IndexOf("RestoreBookHeaderTableName:Meses"),
                      pasos.IndexOf("NonQuery:Truncate table [dbCATRESPALDOS];"), pasos.Count - 1}
-        Assert.Equal(orden.OrderBy(Function(i) i), orden)
         Assert.DoesNotContain(-1, orden)
+        Assert.Equal(orden.OrderBy(Function(i) i), orden)
         Assert.Equal(47, New CLS_Book().GetId("Meses"))
         Assert.Empty(Llamadas("VerifyPermissions", "CreateMenuItem", "InsertParent", "InstallBackgroundImage"))
-        Assert.Contains("CLS_PRILAZAZalbenoBAL.ExecuteAssemblyBookStructure: CLS_PRILAZAZalbenoBAL.InsertProcessDefault: -- dbCATRESPALDOS -- SaveCatalogoFijo.Save dbCATRESPALDOS: ", salida.ToString())
     End Sub
 
 End Class

@@ -71,5 +71,35 @@ Namespace My.Resources
                 Return ResourceManager.GetString("Acum_Mensual_Migracion_Zalbeno_ConceptosSAT", resourceCulture)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the catalogue workbook of the concepts each regime admits.
+        '''</summary>
+        Friend ReadOnly Property RegimenDeduPerc_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("RegimenDeduPerc_REG", resourceCulture)
+                Return CType(obj, Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the catalogue workbook of the viewer's concept rules.
+        '''</summary>
+        Friend ReadOnly Property ReglasConceptosVisor_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("ReglasConceptosVisor_REG", resourceCulture)
+                Return CType(obj, Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the catalogue workbook of the payroll categories.
+        '''</summary>
+        Friend ReadOnly Property dbCATEGORIASNOMINA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCATEGORIASNOMINA_REG", resourceCulture)
+                Return CType(obj, Byte())
+            End Get
+        End Property
     End Module
 End Namespace

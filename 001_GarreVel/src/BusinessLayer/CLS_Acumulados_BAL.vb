@@ -5,8 +5,9 @@ Namespace BusinessLayer
 
     ''' <summary>
     ''' The accumulation books (monthly, bimonthly, annual): the payroll's book, in dbTrabAcum_ with
-    ''' the period's letter, and the module's copy of it (the INVERT variant, named with "_TMP"),
-    ''' which the monthly migration query reads as dbAcum_ with the letter and "_Zalbeno".
+    ''' the period's letter, and its INVERT variant named with " TMP Nomina" (as
+    ''' CLS_Acum_M_Zalbeno_DAL.BookNameNomina), in the same tables with "_Nomina". The monthly
+    ''' "_TMP" book is CLS_Acum_M_Zalbeno_BAL's.
     ''' </summary>
     Public MustInherit Class CLS_Acumulados_BAL
         Inherits CLS_Libro_BAL
@@ -19,22 +20,26 @@ Namespace BusinessLayer
         End Sub
 
         Public Function GetBookStructureINVERT(ByVal AssemblyName As String) As CLS_BookStructure
-            Return GetBookStructure(Me.GetType().Name, AssemblyName, m_BookName & "_TMP", String.Format("dbAcum_{0}_Zalbeno", m_Letra),
-                                    String.Format("dbAcum_{0}_Zalbeno_det", m_Letra), m_Campos)
+            Return GetBookStructure(Me.GetType().Name, AssemblyName, m_BookName & " TMP Nomina", String.Format("dbTrabAcum_{0}_Nomina", m_Letra),
+                                    String.Format("dbTrabAcum_{0}_det_Nomina", m_Letra), GetTemplateFieldCollection())
         End Function
 
     End Class
 
-    ''' <summary>The fields are those CLS_Acum_M_Zalbeno_DAL writes in the book.</summary>
+    ''' <summary>
+    ''' The book CLS_Acum_M_Zalbeno_DAL writes; its fields are those of the Zalbeno book
+    ''' (CLS_Acum_M_Zalbeno_BAL).
+    ''' </summary>
     Public Class CLS_AcumuladosMensualBAL
         Inherits CLS_Acumulados_BAL
         Public Const BookName As String = CLS_Acum_M_Zalbeno_DAL.BookName
         Public Sub New()
-            MyBase.New(BookName, "M", {"CLAVE_TRABAJADOR,Clave trabajador,Clave,50,0,E", "CLAVE_CONCEPTO,Clave concepto,Clave,50,0,E", "ANIO,Año,Numero,0,0,E"}.
-                       Concat(CamposMeses).
-                       Concat({"clave_empresa,Clave empresa,Texto,50,0,E", "DESCRIPCION,Descripción,Texto,500,0,E", "TIPO,Tipo,Texto,50,0,E",
-                               "RFC_EMPRESA,RFC empresa,Texto,13,0,E", "RFC_TRABAJADOR,RFC trabajador,Texto,13,0,E", "REFERENCIA_SAT,Referencia SAT,Texto,50,0,E"}).ToArray())
+            MyBase.New(BookName, "M")
         End Sub
+
+        Public Overrides Function GetTemplateFieldCollection() As CLS_Template_Field_Collection
+            Return New CLS_Acum_M_Zalbeno_BAL().GetTemplateFieldCollection()
+        End Function
     End Class
 
     Public Class CLS_AcomuladosBimestralBAL

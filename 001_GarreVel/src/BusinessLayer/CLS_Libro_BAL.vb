@@ -1,5 +1,6 @@
 Imports GarreVel.DataLayer
 Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
+Imports NASA.CONSOFT.CoreFoundation.eBook.EntityObjects
 Imports NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer
 Imports NASA.PROCNASA.BusinessLayer
 Imports NASA.PROCNASA.DataAccess
@@ -25,8 +26,8 @@ Namespace BusinessLayer
 
         Protected ReadOnly m_BookName As String
         Protected ReadOnly m_HeaderTableName As String
-        Protected ReadOnly m_DetailTableName As String
-        Protected ReadOnly m_Campos As String()
+        Private ReadOnly m_DetailTableName As String
+        Private ReadOnly m_Campos As String()
 
         ''' <summary>A book that ChangeBookId numbers: its tables are dbENC and dbDET with the number.</summary>
         Protected Sub New(ByVal BookName As String, ByVal Id As Integer, ByVal ParamArray Campos As String())
@@ -47,22 +48,55 @@ Namespace BusinessLayer
             End Get
         End Property
 
-        Public Function GetTemplateFieldCollection() As CLS_Template_Field_Collection
+        Public Overridable Function GetTemplateFieldCollection() As CLS_Template_Field_Collection
             Return CLS_BookTemplate_BAL.GetTemplateFieldCollection(m_Campos.ToList())
         End Function
 
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
-            Return GetBookStructure(Me.GetType().Name, AssemblyName, m_BookName, m_HeaderTableName, m_DetailTableName, m_Campos)
+            Return GetBookStructure(Me.GetType().Name, AssemblyName, m_BookName, m_HeaderTableName, m_DetailTableName, GetTemplateFieldCollection())
         End Function
 
         ''' <summary>The structure of a book given whole; the book classes' variants come through here.</summary>
         Public Shared Function GetBookStructure(ByVal Clase As String, ByVal AssemblyName As String, ByVal BookName As String, ByVal HeaderTableName As String,
                                                 ByVal DetailTableName As String, ByVal Campos As String()) As CLS_BookStructure
+            Return GetBookStructure(Clase, AssemblyName, BookName, HeaderTableName, DetailTableName, CLS_BookTemplate_BAL.GetTemplateFieldCollection(Campos.ToList()))
+        End Function
+
+        Public Shared Function GetBookStructure(ByVal Clase As String, ByVal AssemblyName As String, ByVal BookName As String, ByVal HeaderTableName As String,
+                                                ByVal DetailTableName As String, ByVal Fields As CLS_Template_Field_Collection) As CLS_BookStructure
             Try
                 Return CLS_BookTemplate_BAL.GetBookStructure(AssemblyName, BookName, HeaderTableName, DetailTableName, String.Format("Book para el registro de {0}", BookName),
-                                                             TemplateVersion, CLS_BookTemplate_BAL.GetTemplateFieldCollection(Campos.ToList()))
+                                                             TemplateVersion, Fields)
             Catch ex As Exception
                 Throw New Exception(String.Format("{0}.GetBookStructure: {1}", Clase, ex.Message), ex)
+            End Try
+        End Function
+
+        ''' <summary>
+        ''' The id of the lookup help so described over two columns of a book's header table,
+        ''' created on first use; 0 while the book is not installed.
+        ''' </summary>
+        Public Shared Function GetHelpId(ByVal Descripcion As String, ByVal BookName As String, ByVal Field1 As String, ByVal Field2 As String,
+                                         ByVal Header1 As String, ByVal Header2 As String) As Integer
+            Try
+                Dim BInfo As CLS_BookInfo = New CLS_Book().GetBook(BookName)
+                If BInfo Is Nothing OrElse BInfo.Id <= 0 Then Return 0
+                Dim Ayuda As New CLS_HELP()
+                Dim Tab As New CLS_TabEstInfo With {.Description = Descripcion}
+                Dim Lista As List(Of CLS_TabEstInfo) = Ayuda.FindBy(Tab)
+                If Lista IsNot Nothing AndAlso Lista.Count > 0 Then Return Lista(0).Id
+                With Tab
+                    .Field1 = Field1
+                    .Field2 = Field2
+                    .Header1 = Header1
+                    .Header2 = Header2
+                    .TableName = BInfo.HeaderTableName
+                    .Code = "AF4-" & BInfo.Id.ToString()
+                    .Status = CLS_TabEstInfo.eStatus.Activa
+                End With
+                Return Ayuda.Save(Tab)
+            Catch ex As Exception
+                Throw New Exception(String.Format("GetHelpId {0}: {1}", Descripcion, ex.Message))
             End Try
         End Function
 

@@ -73,6 +73,25 @@ Namespace My.Resources
         End Property
 
         '''<summary>
+        '''  Looks up a localized resource of type System.Byte[].
+        '''</summary>
+        Friend ReadOnly Property ReglasConceptosZalbeno() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("ReglasConceptosZalbeno", resourceCulture)
+                Return CType(obj, Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to .
+        '''</summary>
+        Friend ReadOnly Property FolderCatalogueSAT() As String
+            Get
+                Return ResourceManager.GetString("FolderCatalogueSAT", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
         '''  Looks up a localized resource of type System.Byte[]: the catalogue workbook of the concepts each regime admits.
         '''</summary>
         Friend ReadOnly Property RegimenDeduPerc_REG() As Byte()

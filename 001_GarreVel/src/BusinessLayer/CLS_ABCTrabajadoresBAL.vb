@@ -10,7 +10,7 @@ Namespace BusinessLayer
     Public Class CLS_ABCTrabajadoresBAL
         Inherits CLS_Libro_BAL
 
-        Public Const BookName As String = "ABC de Trabajadores"
+        Public Const BookName As String = CLS_ABCTrabajadoresDAL.BookName
         Public Const ColumnaFoto As String = "FOTO"
 
         Public Sub New()

@@ -31,6 +31,10 @@ Public Module ModMain
                 Return New xINC100010
             Case "XINC100011"
                 Return New xINC100011
+            Case "AAT"
+                Return New xINC300010
+            Case "XINC280010"
+                Return New xINC280010
         End Select
         Return Nothing
     End Function

@@ -26,8 +26,8 @@ Namespace BusinessLayer
         ''' </summary>
         Public Sub InitGetReceipt(ByVal CallBack As CLS_BackgroundCallBack, ByVal Anio As Integer, ByVal Mes As Integer, ByVal Cancelados As Boolean)
             Try
-                Dim Config = New CLS_InvertConfig_BAL().GetConfig()
-                Dim args As New Hashtable From {{"@Origen", Config.Origin}, {"@IdProyecto", Config.IdProject}, {"@Anio", Anio}, {"@Mes", Mes}, {"@Cancelados", Cancelados}}
+                Dim Configuracion = New CLS_InvertConfig_BAL().GetConfig()
+                Dim args As New Hashtable From {{"@Origen", Configuracion.Origin}, {"@IdProyecto", Configuracion.IdProject}, {"@Anio", Anio}, {"@Mes", Mes}, {"@Cancelados", Cancelados}}
                 Dim Recibos As DataTable = SqlHelper.ExecuteDatatable("SELECT R.UUID AS Name, R.XML, '' AS FullName, R.CANCELADO, R.FECHACANCELADO FROM gRecibos R " &
                                                                       "WHERE R.SATELITE = @Origen AND R.IdProyecto = @IdProyecto AND YEAR(R.FechaPago) = @Anio AND MONTH(R.FechaPago) = @Mes " &
                                                                       "AND (@Cancelados = 1 OR ISNULL(R.CANCELADO, 0) = 0)", args, CONFIG.SystemConnectionString)

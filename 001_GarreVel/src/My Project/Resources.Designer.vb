@@ -71,5 +71,132 @@ Namespace My.Resources
                 Return ResourceManager.GetString("Acum_Mensual_Migracion_Zalbeno_ConceptosSAT", resourceCulture)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[].
+        '''</summary>
+        Friend ReadOnly Property ReglasConceptosZalbeno() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("ReglasConceptosZalbeno", resourceCulture)
+                Return CType(obj, Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to .
+        '''</summary>
+        Friend ReadOnly Property FolderCatalogueSAT() As String
+            Get
+                Return ResourceManager.GetString("FolderCatalogueSAT", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the yearly payroll figures query (total, ISR, workers).
+        '''</summary>
+        Friend ReadOnly Property CifrasAnualesNomina() As String
+            Get
+                Return ResourceManager.GetString("CifrasAnualesNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the payroll concept totals query.
+        '''</summary>
+        Friend ReadOnly Property ConceptosNomina() As String
+            Get
+                Return ResourceManager.GetString("ConceptosNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the SAT key totals query.
+        '''</summary>
+        Friend ReadOnly Property ConceptosSat() As String
+            Get
+                Return ResourceManager.GetString("ConceptosSat", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the SAT key breakdown query of the Visor SAT.
+        '''</summary>
+        Friend ReadOnly Property DetalleVisorNomina() As String
+            Get
+                Return ResourceManager.GetString("DetalleVisorNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the imported payroll lines query.
+        '''</summary>
+        Friend ReadOnly Property LineasNomina() As String
+            Get
+                Return ResourceManager.GetString("LineasNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the employment subsidy query.
+        '''</summary>
+        Friend ReadOnly Property SubsidioEmpleo() As String
+            Get
+                Return ResourceManager.GetString("SubsidioEmpleo", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the Visor SAT control figures batch.
+        '''</summary>
+        Friend ReadOnly Property VisorSatNomina() As String
+            Get
+                Return ResourceManager.GetString("VisorSatNomina", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that moves the staged payroll receipts into the imported ones.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_IMPORTNOMINAMAX() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_IMPORTNOMINAMAX", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that imports the staged accumulated payroll, matching workers by RFC.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_IMPORTACUMULADOSNOMINA() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_IMPORTACUMULADOSNOMINA", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that imports the staged accumulated payroll, matching workers by key.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_IMPORTACUMULADOSNOMINASINRFC() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_IMPORTACUMULADOSNOMINASINRFC", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that cancels the staged accumulated payroll.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_CANCELTRABACUM() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_CANCELTRABACUM", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the procedure that prepares the staged accumulated payroll to replace the imported one.
+        '''</summary>
+        Friend ReadOnly Property usp_RPT_VALIDAREVERTACUM() As String
+            Get
+                Return ResourceManager.GetString("usp_RPT_VALIDAREVERTACUM", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

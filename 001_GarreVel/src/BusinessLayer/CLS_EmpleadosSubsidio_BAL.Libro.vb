@@ -7,11 +7,9 @@ Namespace BusinessLayer
     Partial Public Class CLS_EmpleadosSubsidio_BAL
 
         Public Const BookName As String = "EmpleadosSubsidio"
-        Public Const HeaderTableName As String = "dbEmpleadosSubsidio"
-        Public Const DetailTableName As String = "dbEmpleadosSubsidioDet"
 
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
-            Return CLS_Libro_BAL.GetBookStructure("CLS_EmpleadosSubsidio_BAL", AssemblyName, BookName, HeaderTableName, DetailTableName, {
+            Return CLS_Libro_BAL.GetBookStructure("CLS_EmpleadosSubsidio_BAL", AssemblyName, BookName, "dbEmpleadosSubsidio", "dbEmpleadosSubsidioDet", {
                                                   CLS_EmpleadosSubsidio_INFO.FieldNames.Header.RFCEmisor & ",RFC emisor,Texto,13,0,E",
                                                   CLS_EmpleadosSubsidio_INFO.FieldNames.Header.RFCReceptor & ",RFC receptor,Texto,13,0,E",
                                                   CLS_EmpleadosSubsidio_INFO.FieldNames.Header.Ejercicio & ",Ejercicio,Numero,0,0,E",

@@ -1,3 +1,4 @@
+Imports GarreVel.DataLayer
 Imports GarreVel.EntityObjects
 Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
 
@@ -10,12 +11,12 @@ Namespace BusinessLayer
     ''' </summary>
     Partial Public Class CLS_VISORSATNOMINA_BAL
 
-        Public Const BookName As String = "VISORSATNOMINA"
+        Public Const BookName As String = CLS_VISORSATNOMINA_DAL.BookName
         Public Const BookNameNomina As String = BookName & " Nomina"
-        Public Const HeaderTableName As String = "dbVISORSATNOMINA"
-        Public Const DetailTableName As String = "dbVISORSATNOMINADet"
-        Public Const HeaderTableNameNomina As String = "dbVISORSATNOMINA_Nomina"
-        Public Const DetailTableNameNomina As String = "dbVISORSATNOMINA_NominaDet"
+        Private Const HeaderTableName As String = "dbVISORSATNOMINA"
+        Private Const DetailTableName As String = "dbVISORSATNOMINADet"
+        Private Const HeaderTableNameNomina As String = "dbVISORSATNOMINA_Nomina"
+        Private Const DetailTableNameNomina As String = "dbVISORSATNOMINA_NominaDet"
 
         Private Shared ReadOnly CamposVisor As String() = {
             CLS_VISORSATNOMINA_INFO.FieldNames.Header.Concepto & ",Concepto,Texto,500,0,E",

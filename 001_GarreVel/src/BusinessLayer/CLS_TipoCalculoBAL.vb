@@ -47,26 +47,7 @@ Namespace BusinessLayer
         ''' book is not installed.
         ''' </summary>
         Public Function GetHelpId() As Integer
-            Try
-                Dim BInfo As CLS_BookInfo = New CLS_Book().GetBook(BookName)
-                If BInfo Is Nothing OrElse BInfo.Id <= 0 Then Return 0
-                Dim Ayuda As New CLS_HELP()
-                Dim Tab As New CLS_TabEstInfo With {.Description = String.Format("AYUDA-{0}", BookName)}
-                Dim Lista As List(Of CLS_TabEstInfo) = Ayuda.FindBy(Tab)
-                If Lista IsNot Nothing AndAlso Lista.Count > 0 Then Return Lista(0).Id
-                With Tab
-                    .Field1 = "Clave"
-                    .Field2 = "Descripcion"
-                    .Header1 = "Clave"
-                    .Header2 = "Descripcion"
-                    .TableName = BInfo.HeaderTableName
-                    .Code = "AF4-" & BInfo.Id.ToString()
-                    .Status = CLS_TabEstInfo.eStatus.Activa
-                End With
-                Return Ayuda.Save(Tab)
-            Catch ex As Exception
-                Throw New Exception(String.Format("CLS_TipoCalculoBAL.GetHelpId: {0}", ex.Message))
-            End Try
+            Return CLS_Libro_BAL.GetHelpId(String.Format("AYUDA-{0}", BookName), BookName, "Clave", "Descripcion", "Clave", "Descripcion")
         End Function
 
         ''' <summary>

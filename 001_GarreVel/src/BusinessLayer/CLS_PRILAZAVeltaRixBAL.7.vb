@@ -28,14 +28,14 @@ Namespace BusinessLayer
         ''' <summary>
         ''' GetDefaultBookStruct renamed a dbCATEGORIASNOMINA table that was not a book to
         ''' dbCATEGORIASNOMINA_TMP, so that the platform could create the book. Its rows and columns
-        ''' move into the book here, numbered from 1, and the old table becomes
-        ''' dbCATEGORIASNOMINA_TMPOLD. Nothing happens when there is no such table.
+        ''' move into the book here, numbered after the rows the install loaded into it, and the old
+        ''' table becomes dbCATEGORIASNOMINA_TMPOLD. Nothing happens when there is no such table.
         ''' </summary>
         Private Sub ChangeColumns()
             Try
                 Dim oExtraBookDAL As New CLS_ExtraBook_DAL
 
-                oExtraBookDAL.CopyEstructureData("dbCATEGORIASNOMINA", "ROW_NUMBER() OVER (ORDER BY (SELECT NULL))")
+                oExtraBookDAL.CopyEstructureData("dbCATEGORIASNOMINA", "(SELECT ISNULL(MAX(NUM_DOC), 0) FROM [dbCATEGORIASNOMINA]) + ROW_NUMBER() OVER (ORDER BY (SELECT NULL))")
             Catch ex As Exception
                 Dim sMessage As String = String.Format("CLS_PRILAZAVeltaRixBAL.ChangeColumns: {0}", ex.Message)
 

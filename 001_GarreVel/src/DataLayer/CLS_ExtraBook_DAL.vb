@@ -171,7 +171,7 @@ Public Class CLS_ExtraBook_DAL
             If oSql IsNot Nothing Then oSql.Dispose()
         End Try
     End Sub
-    Private Shared Function QuoteName(Name As String) As String
+    Friend Shared Function QuoteName(Name As String) As String
         Dim Parts = Name.Split("."c)
         For i As Integer = 0 To Parts.Length - 1
             Parts(i) = "[" & Parts(i).Replace("]", "]]") & "]"

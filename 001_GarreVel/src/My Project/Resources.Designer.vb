@@ -198,5 +198,365 @@ Namespace My.Resources
                 Return ResourceManager.GetString("usp_RPT_VALIDAREVERTACUM", resourceCulture)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCAMPOS_DEM catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCAMPOS_DEM_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCAMPOS_DEM_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCAT_BANCOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCAT_BANCOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCAT_BANCOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCAT_BANCOS_SAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCAT_BANCOS_SAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCAT_BANCOS_SAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCATRESPALDOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCATRESPALDOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCATRESPALDOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCODIGOSPOSTALES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCODIGOSPOSTALES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCODIGOSPOSTALES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCON_CONFIG catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCON_CONFIG_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCON_CONFIG_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDEMCONFIG catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDEMCONFIG_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDEMCONFIG_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDEMRENGLON catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDEMRENGLON_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDEMRENGLON_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbFESTIVOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbFESTIVOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbFESTIVOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbINSTITUCIONES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbINSTITUCIONES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbINSTITUCIONES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbMETODOPAGO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbMETODOPAGO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbMETODOPAGO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbMODOOPERACION catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbMODOOPERACION_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbMODOOPERACION_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbORIGENRECURSOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbORIGENRECURSOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbORIGENRECURSOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPERCDEDUSAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPERCDEDUSAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPERCDEDUSAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPOLIZA_Path catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPOLIZA_PATH_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPOLIZA_PATH_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbRECIBOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbRECIBOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbRECIBOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbREFUNICA catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbREFUNICA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbREFUNICA_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbREGIMENCONTRATA catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbREGIMENCONTRATA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbREGIMENCONTRATA_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbREGIMENFISCALSAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbREGIMENFISCALSAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbREGIMENFISCALSAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbRESPALDOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbRESPALDOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbRESPALDOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbSTPSOcupaciones catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbSTPSOcupaciones_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbSTPSOcupaciones_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbSTPSProbatorios catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbSTPSPROBATORIOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbSTPSPROBATORIOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbSTPSTematicas catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbSTPSTEMATICAS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbSTPSTEMATICAS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTABLASISR catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTABLASISR_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTABLASISR_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTIPOSCONTRATOSSAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTIPOSCONTRATOSSAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTIPOSCONTRATOSSAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTIPOSJORNADAS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTIPOSJORNADAS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTIPOSJORNADAS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTITULOSRE catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTITULOSRE_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTITULOSRE_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbUMA catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbUMA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbUMA_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtCRITERIOSISR catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtCRITERIOSISR_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtCRITERIOSISR_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtENC_ESCOLARIDAD catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtENC_ESCOLARIDAD_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtENC_ESCOLARIDAD_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtDET_ESCOLARIDAD catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtDET_ESCOLARIDAD_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtDET_ESCOLARIDAD_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtENTIDADES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtENTIDADES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtENTIDADES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtRAMAIMSS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtRAMAIMSS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtRAMAIMSS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtSECUELAS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtSECUELAS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtSECUELAS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtTPoRIESGO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtTPORIESGO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtTPORIESGO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTIPOSPAGO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTIPOSPAGO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTIPOSPAGO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
     End Module
 End Namespace

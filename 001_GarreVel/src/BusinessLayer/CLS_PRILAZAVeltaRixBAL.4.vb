@@ -174,7 +174,8 @@ Namespace BusinessLayer
             End Try
         End Function
         Public Sub Actualiza_FOL_ACT(BookNumber As String)
-
+            Dim oDAL As New DataLayer.CLS_PRILAZAZalbenoDAL
+            oDAL.ActualizaFolAct("dbENC" & BookNumber)
         End Sub
 
         Public Sub BulkIns(BookName As String, dt As DataTable)

@@ -78,6 +78,19 @@ Namespace DataLayer
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Sets the folio of the book whose header table is TableName past the highest NUM_DOC that
+        ''' the table holds (1 when it is empty), after its rows were reloaded.
+        ''' </summary>
+        Public Sub ActualizaFolAct(ByVal TableName As String)
+            Try
+                Dim args As New Hashtable From {{"@Tabla", TableName}}
+                SqlHelper.ExecuteNonQuery(String.Format("UPDATE DBCONF_BLOQ SET FOL_ACT = (SELECT ISNULL(MAX(NUM_DOC), 0) + 1 FROM {0}) WHERE CVE_BLOQ IN (SELECT CVE_BLOQ FROM DBMAESTRA WHERE TAB_ENC = @Tabla)", CLS_ExtraBook_DAL.QuoteName(TableName)), args, CONFIG.SystemConnectionString)
+            Catch ex As Exception
+                Throw New Exception(String.Format("CLS_PRILAZAZalbenoDAL.ActualizaFolAct: {0}", ex.Message))
+            End Try
+        End Sub
+
         ''' <summary>"CLAVE VARCHAR(10)" gives "[CLAVE] VARCHAR(10) NULL".</summary>
         Private Shared Function DefineColumna(ByVal Columna As String) As String
             Dim iEspacio As Integer = Columna.IndexOf(" "c)

@@ -558,5 +558,106 @@ Namespace My.Resources
                 Return CType(obj,Byte())
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that creates the fixed tables the workbooks fill (profiles).
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Scrips_Tablas_Fijas_() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Scrips_Tablas_Fijas_", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script of the XML migration from the AUDITANET origin.
+        '''</summary>
+        Friend ReadOnly Property sps_MigraXML_AuditaNET_Zalbeno() As String
+            Get
+                Return ResourceManager.GetString("sps_MigraXML_AuditaNET_Zalbeno", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that drops the payroll import procedures.
+        '''</summary>
+        Friend ReadOnly Property sp_Drop_Store_Procedures1() As String
+            Get
+                Return ResourceManager.GetString("sp_Drop_Store_Procedures1", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that drops the module's own procedures.
+        '''</summary>
+        Friend ReadOnly Property sp_Drop_Store_Procedures2() As String
+            Get
+                Return ResourceManager.GetString("sp_Drop_Store_Procedures2", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that creates usp_RPT_VALIDAXMLREGIMEN.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures1() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures1", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 2 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures2() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures2", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 3 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures3() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures3", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 4 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures4() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures4", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 5 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures5() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures5", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPERFILES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPERFILES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPERFILES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPERFILES_USUARIO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPERFILES_USUARIO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPERFILES_USUARIO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
     End Module
 End Namespace

@@ -1,0 +1,3 @@
+-- Part 4 of the procedures that the install creates: none is left for this part. The payroll
+-- import's procedures are created by CLS_ImportINomina_DAL (DefaultStored), after
+-- sp_Drop_Store_Procedures1 dropped them.

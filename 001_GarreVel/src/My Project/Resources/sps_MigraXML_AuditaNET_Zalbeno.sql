@@ -1,0 +1,3 @@
+-- XML migration from the AUDITANET origin: nothing to move into the module's tables. Receipts of
+-- a database origin stay in the platform's gRecibos and are read from there when they are
+-- imported (CLS_gMaestra_BAL.InitGetReceipt).

@@ -5,8 +5,8 @@ Namespace DataLayer
 
     ''' <summary>
     ''' The module's fixed catalogue tables: their columns (each "NAME TYPE", in the order of the
-    ''' workbook that fills the table), their creation when missing, and the columns added to tables
-    ''' that an older install created.
+    ''' workbook that fills the table), their creation when missing, the columns added to tables
+    ''' that an older install created, and the folio of a numbered book whose rows were reloaded.
     ''' </summary>
     Public Class CLS_PRILAZAZalbenoDAL
 

@@ -3,6 +3,7 @@ Imports System.Resources
 Imports System.Text.RegularExpressions
 Imports GarreVel.BusinessLayer
 Imports GarreVel.DataLayer
+Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
 Imports NASA.PROCNASA.DataAccess
 
 ' The install's jobs on the fixed catalogues and its SQL scripts, through the module class.
@@ -57,6 +58,25 @@ Public Class CatalogosFijosTests
             Assert.NotEqual(0, dt.Rows.Count)
         Next
         Assert.Equal(32, oModulo.GetDataFijo("dtENTIDADES").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GetDataFijo_LosLibrosNumeradosTraenLasColumnasDeSuTablaYAlMenosUnRegistro()
+        Dim oModulo As New CLS_PRILAZAVeltaRixBAL()
+        Dim libros = GetType(CLS_Libro_BAL).Assembly.GetTypes().
+            Where(Function(t) t.IsSubclassOf(GetType(CLS_Libro_BAL)) AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing).
+            Select(Function(t) CType(Activator.CreateInstance(t), CLS_Libro_BAL).GetBookStructure("VeltaRix")).ToList()
+        For Each sTabla In {"dbENC11", "dbENC14", "dbENC20", "dbENC47", "dbENC49", "dbENC63", "dbDET63", "dbENC64", "dbDET64", "dbENC65",
+                            "dbENC71", "dbENC83", "dbENC96", "dbENC194", "dbDET194", "dbENC199", "dbENC200"}
+            Dim oLibro = libros.Single(Function(l) l.BookInfo.HeaderTableName = sTabla OrElse l.BookInfo.DetailTableName = sTabla)
+            Dim cSeccion As Char = If(sTabla.StartsWith("dbENC"), "E"c, "D"c)
+            Dim esperadas = CLS_StructureBook_DAL.ColumnasLibro.Concat(oLibro.Template.Fields.Cast(Of CLS_Template_Fields)().
+                                                                          Where(Function(f) f.SectionType = cSeccion).Select(Function(f) f.FieldName))
+            Dim dt = oModulo.GetDataFijo(sTabla)
+            Assert.Equal(esperadas, dt.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
+            Assert.NotEqual(0, dt.Rows.Count)
+        Next
+        Assert.Equal(12, oModulo.GetDataFijo("dbENC47").Rows.Count)
     End Sub
 
     <Fact>

@@ -689,5 +689,205 @@ Namespace My.Resources
                 Return CType(obj,Byte())
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC11 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC11_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC11_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC14 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC14_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC14_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC20 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC20_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC20_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC47 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC47_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC47_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC49 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC49_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC49_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC63 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC63_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC63_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDET63 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDET63_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDET63_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC64 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC64_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC64_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDET64 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDET64_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDET64_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC65 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC65_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC65_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC67 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC67_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC67_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC69 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC69_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC69_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC71 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC71_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC71_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC83 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC83_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC83_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC96 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC96_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC96_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC167 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC167_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC167_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC194 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC194_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC194_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDET194 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDET194_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDET194_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC199 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC199_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC199_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC200 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC200_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC200_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
     End Module
 End Namespace

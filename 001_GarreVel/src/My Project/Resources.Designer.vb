@@ -230,6 +230,667 @@ Namespace My.Resources
         End Property
 
         '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCAMPOS_DEM catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCAMPOS_DEM_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCAMPOS_DEM_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCAT_BANCOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCAT_BANCOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCAT_BANCOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCAT_BANCOS_SAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCAT_BANCOS_SAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCAT_BANCOS_SAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCATRESPALDOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCATRESPALDOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCATRESPALDOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCODIGOSPOSTALES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCODIGOSPOSTALES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCODIGOSPOSTALES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbCON_CONFIG catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbCON_CONFIG_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbCON_CONFIG_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDEMCONFIG catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDEMCONFIG_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDEMCONFIG_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDEMRENGLON catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDEMRENGLON_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDEMRENGLON_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbFESTIVOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbFESTIVOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbFESTIVOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbINSTITUCIONES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbINSTITUCIONES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbINSTITUCIONES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbMETODOPAGO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbMETODOPAGO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbMETODOPAGO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbMODOOPERACION catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbMODOOPERACION_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbMODOOPERACION_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbORIGENRECURSOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbORIGENRECURSOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbORIGENRECURSOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPERCDEDUSAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPERCDEDUSAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPERCDEDUSAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPOLIZA_Path catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPOLIZA_PATH_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPOLIZA_PATH_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbRECIBOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbRECIBOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbRECIBOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbREFUNICA catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbREFUNICA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbREFUNICA_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbREGIMENCONTRATA catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbREGIMENCONTRATA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbREGIMENCONTRATA_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbREGIMENFISCALSAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbREGIMENFISCALSAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbREGIMENFISCALSAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbRESPALDOS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbRESPALDOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbRESPALDOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbSTPSOcupaciones catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbSTPSOcupaciones_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbSTPSOcupaciones_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbSTPSProbatorios catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbSTPSPROBATORIOS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbSTPSPROBATORIOS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbSTPSTematicas catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbSTPSTEMATICAS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbSTPSTEMATICAS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTABLASISR catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTABLASISR_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTABLASISR_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTIPOSCONTRATOSSAT catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTIPOSCONTRATOSSAT_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTIPOSCONTRATOSSAT_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTIPOSJORNADAS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTIPOSJORNADAS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTIPOSJORNADAS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTITULOSRE catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTITULOSRE_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTITULOSRE_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbUMA catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbUMA_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbUMA_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtCRITERIOSISR catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtCRITERIOSISR_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtCRITERIOSISR_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtENC_ESCOLARIDAD catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtENC_ESCOLARIDAD_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtENC_ESCOLARIDAD_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtDET_ESCOLARIDAD catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtDET_ESCOLARIDAD_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtDET_ESCOLARIDAD_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtENTIDADES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtENTIDADES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtENTIDADES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtRAMAIMSS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtRAMAIMSS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtRAMAIMSS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtSECUELAS catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtSECUELAS_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtSECUELAS_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dtTPoRIESGO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dtTPORIESGO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dtTPORIESGO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbTIPOSPAGO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbTIPOSPAGO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbTIPOSPAGO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that creates the fixed tables the workbooks fill (profiles).
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Scrips_Tablas_Fijas_() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Scrips_Tablas_Fijas_", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script of the XML migration from the AUDITANET origin.
+        '''</summary>
+        Friend ReadOnly Property sps_MigraXML_AuditaNET_Zalbeno() As String
+            Get
+                Return ResourceManager.GetString("sps_MigraXML_AuditaNET_Zalbeno", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that drops the payroll import procedures.
+        '''</summary>
+        Friend ReadOnly Property sp_Drop_Store_Procedures1() As String
+            Get
+                Return ResourceManager.GetString("sp_Drop_Store_Procedures1", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that drops the module's own procedures.
+        '''</summary>
+        Friend ReadOnly Property sp_Drop_Store_Procedures2() As String
+            Get
+                Return ResourceManager.GetString("sp_Drop_Store_Procedures2", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to the script that creates usp_RPT_VALIDAXMLREGIMEN.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures1() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures1", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 2 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures2() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures2", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 3 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures3() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures3", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 4 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures4() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures4", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string similar to part 5 of the procedures the install creates.
+        '''</summary>
+        Friend ReadOnly Property sp_Create_Store_Procedures5() As String
+            Get
+                Return ResourceManager.GetString("sp_Create_Store_Procedures5", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPERFILES catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPERFILES_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPERFILES_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbPERFILES_USUARIO catalogue workbook.
+        '''</summary>
+        Friend ReadOnly Property dbPERFILES_USUARIO_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbPERFILES_USUARIO_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC11 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC11_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC11_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC14 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC14_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC14_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC20 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC20_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC20_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC47 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC47_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC47_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC49 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC49_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC49_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC63 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC63_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC63_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDET63 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDET63_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDET63_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC64 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC64_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC64_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDET64 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDET64_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDET64_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC65 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC65_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC65_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC67 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC67_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC67_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC69 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC69_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC69_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC71 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC71_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC71_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC83 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC83_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC83_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC96 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC96_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC96_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC167 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC167_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC167_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC194 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC194_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC194_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbDET194 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbDET194_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbDET194_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC199 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC199_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC199_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized resource of type System.Byte[]: the dbENC200 book workbook.
+        '''</summary>
+        Friend ReadOnly Property dbENC200_REG() As Byte()
+            Get
+                Dim obj As Object = ResourceManager.GetObject("dbENC200_REG", resourceCulture)
+                Return CType(obj,Byte())
+            End Get
+        End Property
+
+        '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
         Friend ReadOnly Property ABC_Trabajadores() As System.Drawing.Bitmap

@@ -15,7 +15,12 @@ Public Module ModMain
         End If
 
         [GLOBAL].gUsuario.Login = args(0)
-        If EjecutaProceso(args(2)) Then Return 0
+        Try
+            If EjecutaProceso(args(2)) Then Return 0
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
+            Return 3
+        End Try
         Dim Pantalla As Form = GetScreen(args(2), args.Skip(3).ToArray())
         If Pantalla Is Nothing Then
             MessageBox.Show(String.Format("No existe una pantalla para el código {0}.", args(2)), "VeltaRix")
@@ -31,6 +36,10 @@ Public Module ModMain
             Case "AAC"
                 Dim ImportNomina As New GarreVel.BusinessLayer.CLS_ImportNomiva_BAL
                 ImportNomina.LimpiaTablas()
+                Return True
+            Case "PRILAZA_INVERT"
+                ' Prints the install's result (1); a step that fails throws its name and message.
+                Console.WriteLine(New GarreVel.BusinessLayer.CLS_PRILAZAVeltaRixBAL().ExecuteAssemblyBookStructure())
                 Return True
         End Select
         Return False

@@ -114,4 +114,21 @@ Public Class InstalacionTests
         Assert.Empty(Llamadas("VerifyPermissions", "CreateMenuItem", "InsertParent", "InstallBackgroundImage"))
     End Sub
 
+    <Fact>
+    Public Sub ChangeColumns_MovesTheRenamedCategoriesTableIntoItsBookAfterTheRowsLoaded()
+        Dim viejas As New DataTable()
+        viejas.Columns.Add("CLAVE")
+        viejas.Columns.Add("DESCRIPCION")
+        viejas.Rows.Add("01", "Base")
+        SqlHelper.Answers("sys.objects") = viejas
+        SqlHelper.Answers("FROM dbCATEGORIASNOMINA_TMP") = viejas
+
+        Call New CLS_PRILAZAVeltaRixBAL().ChangeColumns()
+
+        Dim sentencias = Llamadas("NonQuery").Select(Function(c) c.Text).ToList()
+        Assert.StartsWith(String.Format("INSERT INTO dbCATEGORIASNOMINA(CVE_BLOQ, FHA_ALTA, USUARIO,NUM_DOC,CLAVE,DESCRIPCION)SELECT {0},GETDATE(),", New CLS_Book().GetId("dbCATEGORIASNOMINA")), sentencias(0))
+        Assert.Contains("(SELECT ISNULL(MAX(NUM_DOC), 0) FROM [dbCATEGORIASNOMINA]) + ROW_NUMBER() OVER (ORDER BY (SELECT NULL)),CLAVE,DESCRIPCION FROM dbCATEGORIASNOMINA_TMP", sentencias(0))
+        Assert.Equal("EXEC sp_rename 'dbCATEGORIASNOMINA_TMP', 'dbCATEGORIASNOMINA_TMPOLD'; ", sentencias.Last())
+    End Sub
+
 End Class

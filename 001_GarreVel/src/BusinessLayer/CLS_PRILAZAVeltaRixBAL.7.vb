@@ -31,7 +31,7 @@ Namespace BusinessLayer
         ''' move into the book here, numbered after the rows the install loaded into it, and the old
         ''' table becomes dbCATEGORIASNOMINA_TMPOLD. Nothing happens when there is no such table.
         ''' </summary>
-        Private Sub ChangeColumns()
+        Friend Sub ChangeColumns()
             Try
                 Dim oExtraBookDAL As New CLS_ExtraBook_DAL
 

@@ -113,4 +113,31 @@ Public Class LibrosModuloTests
         Assert.Equal(filas, folio.Parameters("@Filas"))
     End Sub
 
+    <Fact>
+    Public Sub GetDefaultBookStruct_GivesTheModulesBooksInOrderAndTestModeStopsAfterTheSubsidyBook()
+        Dim modulo As New CLS_PRILAZAVeltaRixBAL()
+        Dim nombres = modulo.GetDefaultBookStruct().Select(Function(b) b.BookInfo.Name).ToList()
+        Assert.Equal(81, nombres.Distinct().Count())
+        Assert.Equal(nombres.Count, nombres.Distinct().Count())
+        Assert.Equal("InvertConfig", nombres.First())
+        For Each par In {("ReciboNomina", "ReciboNominaINV"), ("ComplementoNomina", "ComplementoNominaINV"), ("DeduccionesNomina", "DeduccionesNominaINV"),
+                         ("PercepcionesNomina", "PercepcionesNominaINV"), ("OtrosPagosNomina", "OtrosPagosNominaINV"), ("IncapacidadesNomina", "IncapacidadesNominaINV"),
+                         ("ConceptosVisor", "CatConceptosVisor"), ("VISORSATNOMINA", "VISORSATNOMINA Nomina"), ("Acumulados Mensual", "Acumulados Mensual TMP Nomina"),
+                         ("Acumulados Bimestral", "Acumulados Bimestral TMP Nomina"), ("Acumulados Anual", "Acumulados Anual TMP Nomina"), ("NominaXml", "NominaXmlINV")}
+            Assert.Equal(nombres.IndexOf(par.Item1) + 1, nombres.IndexOf(par.Item2))
+        Next
+        Assert.Equal({"dbCATEGORIASNOMINA", "Acumulados Mensual_TMP", "Condicionales para consultar", "Reglas conceptos", "NominaXml", "NominaXmlINV"}, nombres.Skip(75))
+
+        modulo.TypePRILAZA = 1
+        Dim prueba = modulo.GetDefaultBookStruct().Select(Function(b) b.BookInfo.Name).ToList()
+        Assert.Equal("EmpleadosSubsidio", prueba.Last())
+        Assert.Equal(nombres.Take(prueba.Count), prueba)
+    End Sub
+
+    <Fact>
+    Public Sub Module_GivesThePlatformItsNameDescriptionAndUrl()
+        Dim modulo As CLS_AssemblyStructure = New CLS_PRILAZAVeltaRixBAL()
+        Assert.Equal({"VeltaRix", "Sistema de nómina Invert.", "http://www.payroll-core.example"}, {modulo.GetAssemblyName(), modulo.GetAssemblyDescription(), modulo.GetAssemblyUrl()})
+    End Sub
+
 End Class

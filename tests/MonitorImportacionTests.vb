@@ -19,19 +19,8 @@ Public Class MonitorImportacionTests
         Directory.Delete(m_Entrada, True)
     End Sub
 
-    Private Shared Function Tabla(ByVal columnas As String(), ParamArray filas As Object()()) As DataTable
-        Dim dt As New DataTable()
-        For Each columna In columnas
-            dt.Columns.Add(columna)
-        Next
-        For Each fila In filas
-            dt.Rows.Add(fila)
-        Next
-        Return dt
-    End Function
-
     Private Sub Configura(ByVal automatico As Integer)
-        SqlHelper.Answers("FROM dbInvertConfig") = Tabla({"NUM_DOC", "Origin", "MoveFile", "InputPath", "ProcessAutomatic", "ProcessYear", "TypeSummary"},
+        SqlHelper.Answers("FROM dbInvertConfig") = ReportesNominaTests.Tabla({"NUM_DOC", "Origin", "MoveFile", "InputPath", "ProcessAutomatic", "ProcessYear", "TypeSummary"},
                                                          {1, "XML", 0, m_Entrada, automatico, Now.Year, "RESUMEN"})
     End Sub
 
@@ -44,8 +33,8 @@ Public Class MonitorImportacionTests
         Configura(1)
         File.WriteAllText(Path.Combine(m_Entrada, "r1.xml"), ImportacionNominaTests.Recibo("UUID-1", "1"))
         File.WriteAllText(Path.Combine(m_Entrada, "r2.xml"), ImportacionNominaTests.Recibo("UUID-2", "2"))
-        SqlHelper.Answers("AS TotalTrabajadores") = Tabla({"TotalTrabajadores", "TotalComprobantes"}, {2, 2})
-        SqlHelper.Answers("usp_RPT_IMPORTNOMINAMAX") = Tabla({"Res"}, {"0"})
+        SqlHelper.Answers("AS TotalTrabajadores") = ReportesNominaTests.Tabla({"TotalTrabajadores", "TotalComprobantes"}, {2, 2})
+        SqlHelper.Answers("usp_RPT_IMPORTNOMINAMAX") = ReportesNominaTests.Tabla({"Res"}, {"0"})
 
         Pantalla.Abre("AAT", Sub(f)
                                  Dim forma = DirectCast(f, xINC300010)
@@ -87,7 +76,7 @@ Public Class MonitorImportacionTests
 
     <Fact>
     Public Sub XINC280010_ListsTheImportLog()
-        SqlHelper.Answers("FROM dbBitacoraImportacion ORDER BY") = Tabla({"NUM_DOC", "Fecha", "OrigenDato", "Estatus", "anio", "Meses"},
+        SqlHelper.Answers("FROM dbBitacoraImportacion ORDER BY") = ReportesNominaTests.Tabla({"NUM_DOC", "Fecha", "OrigenDato", "Estatus", "anio", "Meses"},
                                                                          {2, "2024-02-01", "XML", "OK", 2024, 2}, {1, "2024-01-01", "AUDITANET", "ERROR", 2024, 1})
         Pantalla.Abre("xINC280010", Sub(f)
                                         Dim forma = DirectCast(f, xINC280010)

@@ -21,7 +21,8 @@ Public Class ReportesNominaTests
         SqlHelper.Answers("AS Anio") = Tabla({"Anio"}, {2024}, {2023})
     End Sub
 
-    Private Shared Function Tabla(ByVal columnas As String(), ParamArray filas As Object()()) As DataTable
+    ''' <summary>A table with the columns and rows given, for the SQL Server stand-in to answer.</summary>
+    Friend Shared Function Tabla(ByVal columnas As String(), ParamArray filas As Object()()) As DataTable
         Dim dt As New DataTable()
         For Each columna In columnas
             dt.Columns.Add(columna)

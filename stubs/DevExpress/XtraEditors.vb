@@ -297,6 +297,19 @@ Namespace DevExpress.XtraEditors
 
         Public MustOverride Property EditValue As Object
 
+        ''' <summary>The value as text; setting it sets EditValue.</summary>
+        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
+        Public Overrides Property Text As String
+            Get
+                Dim value As Object = EditValue
+                If value Is Nothing OrElse TypeOf value Is DBNull Then Return String.Empty
+                Return Convert.ToString(value)
+            End Get
+            Set(value As String)
+                EditValue = value
+            End Set
+        End Property
+
         Protected Overridable Sub OnEditValueChanged(e As EventArgs)
             RaiseEvent EditValueChanged(Me, e)
         End Sub
@@ -356,17 +369,6 @@ Namespace DevExpress.XtraEditors
                 ShowValue()
                 OnEditValueChanged(EventArgs.Empty)
                 OnTextChanged(EventArgs.Empty)
-            End Set
-        End Property
-
-        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
-        Public Overrides Property Text As String
-            Get
-                If m_Value Is Nothing OrElse TypeOf m_Value Is DBNull Then Return String.Empty
-                Return Convert.ToString(m_Value)
-            End Get
-            Set(value As String)
-                EditValue = value
             End Set
         End Property
 
@@ -519,17 +521,6 @@ Namespace DevExpress.XtraEditors
                 Return If(m_Index >= 0, Properties.Items(m_Index), Nothing)
             End Get
             Set(value As Object)
-                EditValue = value
-            End Set
-        End Property
-
-        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
-        Public Overrides Property Text As String
-            Get
-                If m_Value Is Nothing OrElse TypeOf m_Value Is DBNull Then Return String.Empty
-                Return Convert.ToString(m_Value)
-            End Get
-            Set(value As String)
                 EditValue = value
             End Set
         End Property

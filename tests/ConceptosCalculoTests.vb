@@ -91,16 +91,21 @@ Public Class ConceptosCalculoTests
     End Sub
 
     <Fact>
-    Public Sub Importa_RefusesAProcedureFileNamedOutsideItsFolder()
+    Public Sub Importa_RefusesAProcedureFileNamedOutsideItsFolderOrAMissingFileBeforeDeletingAnyConcept()
+        m_BAL.NewConceptoCalculo(New CLS_ConceptosCalculoInfo With {.Clave = "P001", .Descripcion = "Sueldo", .Orden = 1, .TipoCalculo = 1}, "SET @TOTAL = @CAP1")
+        SqlHelper.Answers("ORDER BY TipoCalculo, Orden") = Conceptos()
+        Dim desde = SqlHelper.Calls.Count
         Dim dentro = Path.Combine(m_Carpeta, "imp")
         Directory.CreateDirectory(dentro)
         File.WriteAllText(Path.Combine(m_Carpeta, "fuera.txt"), "SELECT 1")
         File.WriteAllText(Path.Combine(dentro, "Calculo.txt"), "1|P001|Sueldo|1|1|5|..\fuera.txt" & vbCrLf)
 
         Dim ex = Assert.ThrowsAny(Of Exception)(Function() m_BAL.Importa(dentro))
+        Assert.ThrowsAny(Of Exception)(Function() m_BAL.Importa(Path.Combine(m_Carpeta, "sin_calculo")))
 
         Assert.Contains("no está dentro del directorio de importación", ex.Message)
-        Assert.Equal(0, Conceptos().Rows.Count)
+        Assert.Empty(SqlHelper.Calls.Skip(desde))
+        Assert.Equal(1, Conceptos().Rows.Count)
     End Sub
 
     <Fact>

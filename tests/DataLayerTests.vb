@@ -1,5 +1,6 @@
 Imports GarreVel.DataLayer
 Imports GarreVel.EntityObjects
+Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
 Imports NASA.PROCNASA.DataAccess
 
 Public Class DataLayerTests
@@ -19,6 +20,19 @@ Public Class DataLayerTests
         Assert.Contains("M.MES IN (1,2,3)", sql)
         Assert.Contains("D.CLAVE_CONCEPTO", sql)
         Assert.DoesNotContain("@", sql)
+
+        ' The rules tables go by the names the platform gives the book, the header's included.
+        Dim reglas = CLS_Book.Find(GarreVel.BusinessLayer.CLS_ReglasConceptos_Zalbeno_BAL.BookName)
+        Dim cabecera = reglas.HeaderTableName
+        reglas.HeaderTableName = "dbENC55"
+        Try
+            dal.GetAcumZalbeno("RFC01", 2023, "1", "DETALLE")
+        Finally
+            reglas.HeaderTableName = cabecera
+        End Try
+        sql = SqlHelper.Calls.Last().Text
+        Assert.Contains("LEFT JOIN dbENC55 R ", sql)
+        Assert.Contains("LEFT JOIN " & reglas.DetailTableName & " D ", sql)
     End Sub
 
     <Fact>

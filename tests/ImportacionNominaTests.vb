@@ -55,7 +55,7 @@ Public Class ImportacionNominaTests
 
     Friend Shared Function Recibo(ByVal uuid As String, ByVal empleado As String, Optional ByVal tipo As String = "N", Optional ByVal emisor As String = "EMPRESA SA") As String
         Return $"<?xml version=""1.0"" encoding=""utf-8""?>
-<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""N"" Folio=""{empleado}"" Fecha=""2023-01-15T10:00:00"" SubTotal=""1000"" Descuento=""100"" Total=""900"" Moneda=""MXN"" TipoDeComprobante=""{tipo}"" MetodoPago=""PUE"" LugarExpedicion=""01000"">
+<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina12=""http://www.sat.gob.mx/nomina12"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""N"" Folio=""{empleado}"" Fecha=""2023-01-15T10:00:00"" Sello=""SELLO{empleado}"" SubTotal=""1000"" Descuento=""100"" Total=""900"" Moneda=""MXN"" TipoDeComprobante=""{tipo}"" MetodoPago=""PUE"" LugarExpedicion=""01000"">
   <cfdi:Emisor Rfc=""EMP010101AAA"" Nombre=""{emisor}"" RegimenFiscal=""601""/>
   <cfdi:Receptor Rfc=""GOCJ800101AA{empleado}"" Nombre=""GONZALEZ CRUZ JUAN"" UsoCFDI=""P01""/>
   <cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""84111505"" Cantidad=""1"" ClaveUnidad=""ACT"" Descripcion=""Pago de nómina"" ValorUnitario=""1000"" Importe=""1000""/></cfdi:Conceptos>
@@ -79,12 +79,13 @@ Public Class ImportacionNominaTests
         File.WriteAllText(Path.Combine(m_Entrada, "r8.xml"), Recibo("UUID-8", "8"))
         File.WriteAllText(Path.Combine(m_Entrada, "factura.xml"), Recibo("UUID-F", "9", tipo:="I"))
         File.WriteAllText(Path.Combine(m_Entrada, "prueba.xml"), Recibo("UUID-P", "6", emisor:="EMPRESA_PRUEBA_"))
+        File.WriteAllText(Path.Combine(m_Entrada, "v32.xml"), Recibo("UUID-V", "5").Replace("Version=""3.3""", "Version=""3.2"""))
         Configura(m_Entrada)
 
         Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ImportXMl(cb))
 
-        Assert.Equal({"LoadXMLBASE", "LoadXMLBASEHIDE", "Init", "Process", "Process", "Process", "Process", "FIN"}, eventos.Select(Function(e) e.StepCustom))
-        Assert.Equal(4, eventos.Single(Function(e) e.StepCustom = "Init").IntValue)
+        Assert.Equal({"LoadXMLBASE", "LoadXMLBASEHIDE", "Init", "Process", "Process", "Process", "Process", "Process", "FIN"}, eventos.Select(Function(e) e.StepCustom))
+        Assert.Equal(5, eventos.Single(Function(e) e.StepCustom = "Init").IntValue)
 
         Dim recibos = Copiados("dbReciboNomina")
         Assert.Equal({"UUID-7", "UUID-8"}, recibos.Select(Function(r) CStr(r("UUID"))).OrderBy(Function(u) u))
@@ -92,6 +93,7 @@ Public Class ImportacionNominaTests
         Dim xmls = Copiados("dbNominaXml")
         For Each r In recibos
             Dim empleado = CStr(r("Folio"))
+            Assert.Equal("SELLO" & empleado, r("SATSello"))
             Dim complemento = complementos.Single(Function(c) c("IdReciboNomina") = r("NUM_DOC"))
             Assert.Equal(empleado, complemento("NumEmpleado"))
             Assert.Equal("P156W", complemento("Antiguedad"))
@@ -104,9 +106,9 @@ Public Class ImportacionNominaTests
         Assert.Equal(5D, Copiados("dbOtrosPagosNomina").First()("SubsidioCausado"))
 
         Dim rechazados = Copiados("dbLogsErrorNomina")
-        Assert.Equal({"factura.xml:TipoComprobante", "prueba.xml:Recino modo Prueba"}, rechazados.Select(Function(l) $"{l("NombreArchivo")}:{l("Causa")}").OrderBy(Function(t) t))
+        Assert.Equal({"factura.xml:TipoComprobante", "prueba.xml:Recino modo Prueba", "v32.xml:Version"}, rechazados.Select(Function(l) $"{l("NombreArchivo")}:{l("Causa")}").OrderBy(Function(t) t))
 
-        Assert.Equal({"factura.xml", "prueba.xml"}, Directory.GetFiles(m_Entrada).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        Assert.Equal({"factura.xml", "prueba.xml", "v32.xml"}, Directory.GetFiles(m_Entrada).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
         Assert.Equal({"r7.xml", "r8.xml"}, Directory.GetFiles(m_Salida).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
     End Sub
 
@@ -151,7 +153,7 @@ Public Class ImportacionNominaTests
         Dim Ruta = Hoja(Columnas,
                         Linea("T1", "P", "12", 0, "-100.5", 1, "200"),
                         Linea("T2", "D", "020", 2, "-50"),
-                        Linea("T3", "C", "030", 0, "-30", 3, "10"),
+                        Linea("T3", "C", "030", 0, "-30", 3, "-10"),
                         Linea("T4", "N", "040", 0, "5"))
 
         Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportCatalogoNomina_BAL().Prepare(cb, Ruta, True, Nothing))

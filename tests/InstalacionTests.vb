@@ -1,5 +1,3 @@
-Imports System.Globalization
-Imports System.Threading
 Imports DevExpress.XtraSplashScreen
 Imports GarreVel.BusinessLayer
 Imports NASA.CONSOFT.CoreFoundation.eBook.BusinessLayer
@@ -30,7 +28,9 @@ Public Class InstalacionTests
     End Function
 
     <Fact>
-    Public Sub MenuInvert_BuildsTheEightModulesWithTheirItemsAndOptions()
+    Public Sub MenuInvert_BuildsTheEightModulesWithTheirItemsAndOptionsOnce()
+        Call New CLS_PRILAZAVeltaRixBAL().MenuInvert()
+        ' A second install finds the menu and adds nothing.
         Call New CLS_PRILAZAVeltaRixBAL().MenuInvert()
 
         Dim arbol = Menu()
@@ -87,15 +87,11 @@ Public Class InstalacionTests
     Public Sub PrilazaInvert_RunsItsStepsInOneUnitOfWorkAndRollsBackAtTheFirstThatNeedsSqlServer()
         Dim fallo As Exception = Nothing
         Pantalla.Ejecuta(Sub()
-                             ' The platform's culture: the concept rules read today's date as dd/MM/yyyy.
-                             Dim cultura = Thread.CurrentThread.CurrentCulture
-                             Thread.CurrentThread.CurrentCulture = New CultureInfo("es-MX")
                              Try
                                  ModMain.EjecutaProceso("PRILAZA_INVERT")
                              Catch ex As Exception
                                  fallo = ex
                              Finally
-                                 Thread.CurrentThread.CurrentCulture = cultura
                                  SplashScreenManager.CloseForm()
                              End Try
                          End Sub)

@@ -11,10 +11,10 @@ Public Class ReglasConceptosTests
         SqlHelper.Reset()
     End Sub
 
-    ''' <summary>Runs with the culture of the program's users, whose short date SaveRegla parses as dd/MM/yyyy.</summary>
-    Private Shared Sub ConCulturaMexicana(ByVal accion As Action)
+    ''' <summary>Runs with the given culture: the rules are stamped with today's date whatever its short date format.</summary>
+    Private Shared Sub ConCultura(ByVal cultura As String, ByVal accion As Action)
         Dim anterior = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-MX")
+        Thread.CurrentThread.CurrentCulture = New CultureInfo(cultura)
         Try
             accion()
         Finally
@@ -43,7 +43,7 @@ Public Class ReglasConceptosTests
 
     <Fact>
     Public Sub UpdateReglasConceptosZalbeno_NumbersHeadersInSheetOrderAndGivesChildrenTheirParentsNumber()
-        ConCulturaMexicana(Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().UpdateReglasConceptosZalbeno())
+        ConCultura("en-US", Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().UpdateReglasConceptosZalbeno())
 
         Assert.Equal({"1 P001", "2 D001"}, Copiados("dbRulesConcepts"))
         Assert.Equal({"1 P001", "1 001", "2 D001", "2 002"}, Copiados("dbRulesConceptsDet"))
@@ -55,24 +55,28 @@ Public Class ReglasConceptosTests
     End Sub
 
     <Fact>
-    Public Sub SaveRegla_FindsAParentBelowItsChildAndSkipsRowsWithoutKey()
+    Public Sub SaveRegla_FindsAParentBelowItsChildSkipsRowsWithoutKeyAndKeepsTheDefaultOfBlankYesNoCells()
         Dim datos = Hoja({"001", "Sueldos", "P", "P001"}, {"", "sin clave", "P", ""}, {"P001", "Sueldo", "P", ""})
+        For Each columna In {"EXISTECONCEPTO", "CONSERVARTODO", "OPERACION", "CONSERVAR"}
+            datos.Tables(0).Rows(2)(columna) = DBNull.Value
+        Next
 
-        ConCulturaMexicana(Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos))
+        ConCultura("es-MX", Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos))
 
         Assert.Equal({"1 P001"}, Copiados("dbRulesConcepts"))
         Assert.Equal({"1 001", "1 P001"}, Copiados("dbRulesConceptsDet"))
+        Assert.Equal(DBNull.Value, SqlHelper.Calls.Single(Function(c) c.Text = "dbRulesConcepts").Rows.Rows(0)("EXISTECONCEPTO"))
     End Sub
 
     <Fact>
-    Public Sub SaveRegla_StoresNothingWhenAChildHasNoParent()
+    Public Sub SaveRegla_KeepsTheStoredRulesWhenAChildHasNoParent()
         Dim datos = Hoja({"P001", "Sueldo", "P", ""}, {"002", "ISR", "D", "D001"})
 
         Dim ex As Exception = Nothing
-        ConCulturaMexicana(Sub() ex = Record.Exception(Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos)))
+        ConCultura("es-MX", Sub() ex = Record.Exception(Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos)))
 
         Assert.StartsWith("CLS_ReglasConceptos_Zalbeno_BAL:", ex.Message)
-        Assert.DoesNotContain(SqlHelper.Calls, Function(c) c.Kind = "BulkCopy")
+        Assert.DoesNotContain(SqlHelper.Calls, Function(c) c.Kind = "BulkCopy" OrElse c.Text.StartsWith("TRUNCATE"))
     End Sub
 
     <Fact>

@@ -90,6 +90,10 @@ Namespace DevExpress.XtraSplashScreen
             If manager IsNot Nothing Then manager.CloseWaitForm()
         End Sub
 
+        Public Shared Sub CloseForm(throwExceptionIfAlreadyClosed As Boolean)
+            CloseForm()
+        End Sub
+
         Public ReadOnly Property IsSplashFormVisible As Boolean
             Get
                 Return m_Form IsNot Nothing AndAlso Not m_Form.IsDisposed AndAlso m_Form.Visible

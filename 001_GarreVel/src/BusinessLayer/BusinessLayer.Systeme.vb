@@ -27,10 +27,9 @@ Partial Public Class CLS_PRILAZAVeltaRixBAL
 
         Try
 
-            ' Names are matched exactly as passed, before trimming, while the file name uses the
-            ' trimmed value. An unmatched name writes nothing, so the read below depends on
-            ' whatever file already sits at that path.
-            Select Case Archivo
+            ' Names are matched trimmed, as the file name uses them. An unmatched name writes
+            ' nothing, so the read below depends on whatever file already sits at that path.
+            Select Case Archivo.Trim
                 Case "dbCAMPOS_DEM" : WriteFile(sFileFullPath, My.Resources.dbCAMPOS_DEM_REG)
                 Case "dbCAT_BANCOS" : WriteFile(sFileFullPath, My.Resources.dbCAT_BANCOS_REG)
                 Case "dbCAT_BANCOS_SAT" : WriteFile(sFileFullPath, My.Resources.dbCAT_BANCOS_SAT_REG)

@@ -199,7 +199,7 @@ Namespace BusinessLayer
             TEditor.Hide = True
             TEditor.Read_Only = False
             TEditor.DefaultValue = ""
-            TEditor.Letter = "E"
+            TEditor.Letter = "F"
             TEditor.SectionType = "E"c
             TEditor.ActualizaChecka = True
 
@@ -219,7 +219,7 @@ Namespace BusinessLayer
             TEditor.Hide = True
             TEditor.Read_Only = False
             TEditor.DefaultValue = ""
-            TEditor.Letter = "F"
+            TEditor.Letter = "G"
             TEditor.SectionType = "E"c
             TEditor.ActualizaChecka = True
 
@@ -239,7 +239,7 @@ Namespace BusinessLayer
             TEditor.Hide = True
             TEditor.Read_Only = False
             TEditor.DefaultValue = ""
-            TEditor.Letter = "G"
+            TEditor.Letter = "H"
             TEditor.SectionType = "E"c
             TEditor.ActualizaChecka = True
 
@@ -259,7 +259,7 @@ Namespace BusinessLayer
             TEditor.Hide = True
             TEditor.Read_Only = False
             TEditor.DefaultValue = ""
-            TEditor.Letter = "H"
+            TEditor.Letter = "I"
             TEditor.SectionType = "E"c
             TEditor.ActualizaChecka = True
 
@@ -664,6 +664,8 @@ Namespace BusinessLayer
         ''' concept. Returns 1 on success; exceptions propagate.
         ''' </summary>
         Public Function Exporta(Directorio As String) As Integer
+            Dim F As FileStream = Nothing
+            Dim FS As FileStream = Nothing
             Try
                 If Not System.IO.Directory.Exists(Directorio) Then
                     System.IO.Directory.CreateDirectory(Directorio)
@@ -673,7 +675,7 @@ Namespace BusinessLayer
                     System.IO.File.Delete(FileName)
                 End If
                 'Creamos el archivo de texto para la exportacion
-                Dim F As FileStream = System.IO.File.Create(FileName)
+                F = System.IO.File.Create(FileName)
                 Dim FileInfo As FileInfo = New FileInfo(FileName)
                 Dim ProcedureFileName As String
                 Dim Data As String = ""
@@ -705,7 +707,7 @@ Namespace BusinessLayer
                     If System.IO.File.Exists(ProcedureFileName) Then
                         System.IO.File.Delete(ProcedureFileName)
                     End If
-                    Dim FS As FileStream = System.IO.File.Create(ProcedureFileName)
+                    FS = System.IO.File.Create(ProcedureFileName)
                     Dim fileInfo2 As Byte() = New UTF8Encoding(True).GetBytes(ProcedimientoInfo.StoredProcedure)
                     FS.Write(fileInfo2, 0, fileInfo2.Length)
                     FS.Close()
@@ -716,6 +718,9 @@ Namespace BusinessLayer
                 Return 1
             Catch ex As Exception
                 Throw (ex)
+            Finally
+                If FS IsNot Nothing Then FS.Dispose()
+                If F IsNot Nothing Then F.Dispose()
             End Try
         End Function
 
@@ -744,23 +749,15 @@ Namespace BusinessLayer
         End Function
 
         Public Function Importa(Directorio As String) As Boolean
+            Dim inputfile As System.IO.StreamReader = Nothing
             Try
                 Dim BAL As CLS_ConceptosCalculoBAL = New CLS_ConceptosCalculoBAL()
                 Dim Conceptos As Generic.List(Of EntityObjects.CLS_ConceptosCalculoInfo) = New Generic.List(Of EntityObjects.CLS_ConceptosCalculoInfo)
                 Dim SP As String
                 Dim fields As String()
                 Dim CalculoFileInfo As System.IO.FileInfo
-                Dim inputfile As System.IO.StreamReader
                 Dim inputline As String
-                'Antes de hacer la importacion, eliminar todos los conceptos y procedimientos almacenados
-                'Pero primero hay que tomar en cuenta que ConceptosCalculo no chacan a sus procedimienttos porque son para la formula
-                'Hay que vaciar los conceptos
-                Conceptos = BAL.GetConceptosCalculo(0)
-                For Each Co As EntityObjects.CLS_ConceptosCalculoInfo In Conceptos
-                    ' The value passed is the concept's IdProcedimiento, and Delete uses it for
-                    ' both the concept delete and the procedure delete.
-                    BAL.Delete(Co.IdProcedimiento)
-                Next
+                Dim Nuevos As New Generic.List(Of KeyValuePair(Of EntityObjects.CLS_ConceptosCalculoInfo, String))
                 ' Exporta writes "Calculo.txt" and this reads "CALCULO.txt". These match only
                 ' because Windows file names are case-insensitive.
                 SP = [String].Format("{0}\CALCULO.txt", Directorio)
@@ -771,8 +768,8 @@ Namespace BusinessLayer
                 'Empezamos a leer los registros para hacer la importacion
                 While (inputline <> Nothing)
                     ' Each line needs at least seven fields, because index 6 holds the procedure
-                    ' file name. A shorter line throws here, after the existing concepts have
-                    ' already been deleted.
+                    ' file name. A shorter line throws here, before any existing concept is
+                    ' deleted.
                     fields = inputline.Split(New Char() {"|"c})
                     Dim ConceptoInfo As EntityObjects.CLS_ConceptosCalculoInfo = New EntityObjects.CLS_ConceptosCalculoInfo()
                     ConceptoInfo.Clave = fields(1)
@@ -786,13 +783,28 @@ Namespace BusinessLayer
                     Dim ProcedimientoFileName As String = GetPathInDirectory(CalculoFileInfo.Directory, fields(6))
                     Dim inputprocedimiento As System.IO.StreamReader = New System.IO.StreamReader(ProcedimientoFileName)
                     Dim SQLProcedimiento As String = inputprocedimiento.ReadToEnd()
-                    'Aqui se debe guardar el concepto y el procedimiento almacenado
-                    BAL.NewConceptoCalculo(ConceptoInfo, SQLProcedimiento)
+                    inputprocedimiento.Close()
+                    Nuevos.Add(New KeyValuePair(Of EntityObjects.CLS_ConceptosCalculoInfo, String)(ConceptoInfo, SQLProcedimiento))
                     inputline = inputfile.ReadLine()
                 End While
+                'Antes de hacer la importacion, eliminar todos los conceptos y procedimientos almacenados
+                'Pero primero hay que tomar en cuenta que ConceptosCalculo no chacan a sus procedimienttos porque son para la formula
+                'Hay que vaciar los conceptos
+                Conceptos = BAL.GetConceptosCalculo(0)
+                For Each Co As EntityObjects.CLS_ConceptosCalculoInfo In Conceptos
+                    ' The value passed is the concept's IdProcedimiento, and Delete uses it for
+                    ' both the concept delete and the procedure delete.
+                    BAL.Delete(Co.IdProcedimiento)
+                Next
+                For Each Nuevo In Nuevos
+                    'Aqui se debe guardar el concepto y el procedimiento almacenado
+                    BAL.NewConceptoCalculo(Nuevo.Key, Nuevo.Value)
+                Next
                 Return True
             Catch ex As Exception
                 Throw (ex)
+            Finally
+                If inputfile IsNot Nothing Then inputfile.Close()
             End Try
         End Function
 
@@ -822,13 +834,7 @@ Namespace BusinessLayer
             Try
                 Dim BAL As CLS_ConceptosCalculoBAL = New CLS_ConceptosCalculoBAL()
                 Dim Conceptos As Generic.List(Of EntityObjects.CLS_ConceptosCalculoInfo) = New Generic.List(Of EntityObjects.CLS_ConceptosCalculoInfo)
-                'Antes de hacer la importacion, eliminar todos los conceptos y procedimientos almacenados
-                'Pero primero hay que tomar en cuenta que ConceptosCalculo no chacan a sus procedimienttos porque son para la formula
-                'Hay que vaciar los conceptos
-                Conceptos = BAL.GetConceptosCalculo(0)
-                For Each Co As EntityObjects.CLS_ConceptosCalculoInfo In Conceptos
-                    BAL.Delete(Co.IdProcedimiento)
-                Next
+                Dim Nuevos As New Generic.List(Of KeyValuePair(Of EntityObjects.CLS_ConceptosCalculoInfo, String))
                 'Empezamos a leer los registros para hacer la importacion
                 Dim DT As DataTable = New DataTable()
                 ' DataTable.ReadXml needs an inline schema to rebuild the columns. It can only
@@ -837,7 +843,8 @@ Namespace BusinessLayer
                 For Each Row As DataRow In DT.Rows
                     Dim Concepto As EntityObjects.CLS_ConceptosCalculoInfo = New EntityObjects.CLS_ConceptosCalculoInfo()
                     ' These assignments rely on implicit conversion. A DBNull cell cannot be
-                    ' converted to String and throws, which stops the import partway through.
+                    ' converted to String and throws, which stops the import before any existing
+                    ' concept is deleted.
                     Concepto.Clave = Row("Clave")
                     Concepto.Descripcion = Row("Descripcion")
                     Concepto.Orden = Row("Orden")
@@ -845,7 +852,17 @@ Namespace BusinessLayer
                     ' The table from GetConceptosCalculoDT must contain a "StoredProcedure"
                     ' column, or this row lookup throws.
                     Dim SP As String = Row("StoredProcedure")
-                    BAL.NewConceptoCalculo(Concepto, SP)
+                    Nuevos.Add(New KeyValuePair(Of EntityObjects.CLS_ConceptosCalculoInfo, String)(Concepto, SP))
+                Next
+                'Antes de hacer la importacion, eliminar todos los conceptos y procedimientos almacenados
+                'Pero primero hay que tomar en cuenta que ConceptosCalculo no chacan a sus procedimienttos porque son para la formula
+                'Hay que vaciar los conceptos
+                Conceptos = BAL.GetConceptosCalculo(0)
+                For Each Co As EntityObjects.CLS_ConceptosCalculoInfo In Conceptos
+                    BAL.Delete(Co.IdProcedimiento)
+                Next
+                For Each Nuevo In Nuevos
+                    BAL.NewConceptoCalculo(Nuevo.Key, Nuevo.Value)
                 Next
                 Return True
             Catch ex As Exception

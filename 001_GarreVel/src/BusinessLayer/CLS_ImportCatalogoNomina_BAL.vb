@@ -337,7 +337,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("ABRIL") = importeMayor
                     End If
                 Else
-                    Deducc("ABRIL") = importeMayor
+                    Deducc("ABRIL") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("MAYO"))
@@ -349,7 +349,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("MAYO") = importeMayor
                     End If
                 Else
-                    Deducc("MAYO") = importeMayor
+                    Deducc("MAYO") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("JUNIO"))
@@ -361,7 +361,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("JUNIO") = importeMayor
                     End If
                 Else
-                    Deducc("JUNIO") = importeMayor
+                    Deducc("JUNIO") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("JULIO"))
@@ -373,7 +373,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("JULIO") = importeMayor
                     End If
                 Else
-                    Deducc("JULIO") = importeMayor
+                    Deducc("JULIO") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("AGOSTO"))
@@ -385,7 +385,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("AGOSTO") = importeMayor
                     End If
                 Else
-                    Deducc("AGOSTO") = importeMayor
+                    Deducc("AGOSTO") = Math.Abs(importeMayor)
                 End If
 
 
@@ -398,7 +398,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("SEPTIEMBRE") = importeMayor
                     End If
                 Else
-                    Deducc("SEPTIEMBRE") = importeMayor
+                    Deducc("SEPTIEMBRE") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("OCTUBRE"))
@@ -410,7 +410,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("OCTUBRE") = importeMayor
                     End If
                 Else
-                    Deducc("OCTUBRE") = importeMayor
+                    Deducc("OCTUBRE") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("NOVIEMBRE"))
@@ -422,7 +422,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("NOVIEMBRE") = importeMayor
                     End If
                 Else
-                    Deducc("NOVIEMBRE") = importeMayor
+                    Deducc("NOVIEMBRE") = Math.Abs(importeMayor)
                 End If
 
                 importeMayor = ConvertValue(Data.Rows(i)("DICIEMBRE"))
@@ -434,7 +434,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
                         Deducc("DICIEMBRE") = importeMayor
                     End If
                 Else
-                    Deducc("DICIEMBRE") = importeMayor
+                    Deducc("DICIEMBRE") = Math.Abs(importeMayor)
                 End If
 
 

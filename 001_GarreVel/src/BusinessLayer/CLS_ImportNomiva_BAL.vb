@@ -146,8 +146,8 @@ Namespace BusinessLayer
                         If dsxml.Tables("Comprobante").Rows(0)("Version").ToString = "3.2" Then
 
                         End If
-                        ' Only version 3.3 builds rows. Other versions add no row and no log
-                        ' entry, yet they still reach the batch check and the move step below.
+                        ' Only version 3.3 builds rows. Other versions are logged with Causa
+                        ' "Version" and skipped, so the file stays in InputPath.
                         If dsxml.Tables("Comprobante").Rows(0)("Version").ToString = "3.3" Then
                             Dim Cfd3_3 As New Comprobante
                             If ConfigInvertInfo.Origin.Equals("XML") Then
@@ -175,7 +175,7 @@ Namespace BusinessLayer
                             newrow("Folio") = Cfd3_3.Folio
                             newrow("Fecha") = Cfd3_3.Fecha
                             newrow("UUID") = dsxml.Tables("TimbreFiscalDigital").Rows(0)("UUID").ToString
-                            newrow("SATSello") = Cfd3_3.Serie
+                            newrow("SATSello") = Cfd3_3.Sello
                             newrow("NoCertificado") = Cfd3_3.NoCertificado
                             newrow("FechaTimbrado") = dsxml.Tables("TimbreFiscalDigital").Rows(0)("FechaTimbrado").ToString
                             newrow("Subtotal") = Cfd3_3.SubTotal
@@ -363,6 +363,14 @@ Namespace BusinessLayer
                             End If
                             NominaXml.AddRow(newrowXml)
 
+                        Else
+                            newrow = dbLogsErrorNomina.Data.NewRow
+                            newrow("Fecha") = DateTime.Now
+                            newrow("UsuarioError") = NASA.PROCNASA.GLOBAL.gUsuario.Login
+                            newrow("NombreArchivo") = dtFiles.Rows(i)("Name")
+                            newrow("Causa") = "Version"
+                            dbLogsErrorNomina.AddRow(newrow)
+                            Continue For
                         End If
 
 

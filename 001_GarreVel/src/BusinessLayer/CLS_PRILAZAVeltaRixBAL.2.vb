@@ -405,6 +405,7 @@ Namespace BusinessLayer
                 ' text>". Only the text is carried into the new exception.
                 Dim msg As String = $"CLS_PRILAZAZalbenoBAL.InsertProcessDefault: -- {ScriptId} -- {ex.Message}"
                 Console.WriteLine(msg)
+                DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm(False)
                 Throw New Exception(msg)
             End Try
         End Sub

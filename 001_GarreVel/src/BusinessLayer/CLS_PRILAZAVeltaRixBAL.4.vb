@@ -20,7 +20,7 @@ Namespace BusinessLayer
                 Dim parentId As Integer
                 ' The whole group is built only when no row matches this filter. If one exists,
                 ' nothing is inserted.
-                Dim select2 As Array = table2.Select("Description = 'Utilerias' and ProgramCode = 'Zalbeno'")
+                Dim select2 As Array = table2.Select("Description = 'Fiscales' and ProgramCode = 'Zalbeno'")
 
                 If select2.Length <= 0 Then
                     Dim parent As New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
@@ -94,6 +94,9 @@ Namespace BusinessLayer
             End Try
         End Sub
         Public Function SaveCatalogoFijo(BookName As String, Actualizar As String) As Integer
+            Dim cn As SqlConnection = Nothing
+            Dim cmd As SqlCommand = Nothing
+            Dim da As SqlDataAdapter = Nothing
             Try
                 Dim dt As DataTable = GetDataFijo(BookName)
 
@@ -119,9 +122,6 @@ Namespace BusinessLayer
                     ' transaction used below.
                     TruncateLista(SearchSql)
 
-                    Dim cn As SqlConnection = Nothing
-                    Dim cmd As SqlCommand = Nothing
-
                     If SqlHelper.PRILAZAConnections IsNot Nothing Then
                         ' When shared PRILAZA connections exist, the command reuses their connection
                         ' and transaction so it sees the same transactional state.
@@ -138,7 +138,7 @@ Namespace BusinessLayer
                         cmd = New SqlCommand(sqlSearch_, cn)
                     End If
 
-                    Dim da As SqlDataAdapter = New SqlDataAdapter(cmd)
+                    da = New SqlDataAdapter(cmd)
 
                     Using builder As SqlClient.SqlCommandBuilder = New SqlClient.SqlCommandBuilder(da)
                         da.InsertCommand = builder.GetInsertCommand(True).Clone
@@ -171,6 +171,11 @@ Namespace BusinessLayer
                 Dim msg As String = $"SaveCatalogoFijo.Save {BookName}: {ex.Message}"
                 Console.WriteLine(msg)
                 Throw New Exception(msg)
+            Finally
+                ' Only the connection opened here is closed; the shared PRILAZA one stays open.
+                If da IsNot Nothing Then da.Dispose()
+                If cmd IsNot Nothing Then cmd.Dispose()
+                If cn IsNot Nothing AndAlso SqlHelper.PRILAZAConnections Is Nothing Then cn.Close()
             End Try
         End Function
         Public Sub Actualiza_FOL_ACT(BookNumber As String)

@@ -50,6 +50,8 @@ Namespace BusinessLayer
 
             Dim p As New CLS_MENU
             Dim s As List(Of CLS_MenuInfo) = p.FindBy(o)
+            ' A menu stored by an earlier install is kept as it is.
+            If s IsNot Nothing AndAlso s.Count > 0 Then Exit Sub
             Dim x As New CLS_ReportBAL
             Dim bok As New CLS_Book
             Dim subBok As New CLS_SubSet
@@ -203,7 +205,7 @@ Namespace BusinessLayer
             Dim MenuItemAcumuladosNomina As Integer = p.CreateMenuItem(ItemCveModulo, "Acumulados nómina", "Acumulados nómina", "VeltaRix")
             p.CreateMenuOption(MenuItemAcumuladosNomina, "Consulta Acumulados", "Consulta Acumulados", "EXE", $"{m_InvertEXE}", "&USR &PASS AAH ", Nothing, "", "VeltaRix")
             'submenu reportes acumulados 
-            Dim MenuItemReportesAcumulados As Integer = p.CreateMenuItem(ItemCveModulo, "Reportes", "Reportes", "VeltaRix")
+            Dim MenuItemReportesAcumulados As Integer = p.CreateMenuItem(MenuItemAcumuladosNomina, "Reportes", "Reportes", "VeltaRix")
             p.CreateMenuOption(MenuItemReportesAcumulados, "Acum. por Concepto", "Acum. por Concepto", "EXE", $"{m_InvertEXE}", "&USR &PASS 89AC ", CLS_Image.ConvertImageToByteArray(My.Resources.Acumulado_Concepto, ImageFormat.Png), "", "VeltaRix")
             p.CreateMenuOption(MenuItemReportesAcumulados, "Acumulado Fiscal", "Acumulado Fiscal", "EXE", $"{m_InvertEXE}", "&USR &PASS 90 ", CLS_Image.ConvertImageToByteArray(My.Resources.Acumulado_Fiscal, ImageFormat.Png), "", "VeltaRix")
             p.CreateMenuOption(MenuItemReportesAcumulados, "Acum. x Trabajador", "Acum. x Trabajador", "EXE", $"{m_InvertEXE}", "&USR &PASS 97 ", CLS_Image.ConvertImageToByteArray(My.Resources.Acumulado_Trabajador, ImageFormat.Png), "", "VeltaRix")

@@ -42,6 +42,8 @@ Partial Public Class CLS_PRILAZAVeltaRixBAL
         ' This list is read before any entry is created, so it reflects the menu as stored before
         ' this run.
         lstMenu = objMenuBussinessLayer.FindBy(oParamEntity)
+        ' A menu stored by an earlier run is kept as it is.
+        If lstMenu IsNot Nothing AndAlso lstMenu.Count > 0 Then Exit Sub
 
 
         ' BoardBusinessLayer supplies the ids for the REPORTE options, and ReportBook supplies the

@@ -236,6 +236,7 @@ Namespace BusinessLayer
             Catch ex As Exception
 
             End Try
+            clienteWeb.Dispose()
 
             If sw_h = False Then
                 CLS_FileAccess.WriteFile(source, My.Resources.ReglasConceptosZalbeno)
@@ -273,10 +274,8 @@ Namespace BusinessLayer
                 ' ConnectionString. The DALs created above also use their default constructors.
                 mdal.ConnectionString = CONFIG.SystemConnectionString
                 cve_bloq = mdal.GetBookIdbyTableName(dal_book.GetNameTableHeader)
-                ' ParseExact needs the current culture's short date to be exactly dd/MM/yyyy. Any
-                ' other format throws FormatException, which aborts the load before anything is
-                ' truncated. The result is today at midnight.
-                fecha = Date.ParseExact(Date.Now.ToShortDateString(), "dd/MM/yyyy", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                ' Today at midnight, whatever the culture's short date format.
+                fecha = Date.Today
                 str_fecha = fecha
 
                 ' Only the first sheet is read. A DataSet with no tables throws here.
@@ -288,10 +287,9 @@ Namespace BusinessLayer
 
                 'Valida que la hoja tenga registros
                 If (Not dt_gen Is Nothing AndAlso dt_gen.Rows.Count > 0) Then
-                    ' The book is emptied only when the first sheet has rows. With an empty sheet,
-                    ' the loop below still writes the two empty structure tables and passes a row
-                    ' count of 0.
-                    dal_book.TrucateBook()
+                    ' The book is emptied only when the first sheet has rows, after both passes
+                    ' below. With an empty sheet, the loop below still writes the two empty
+                    ' structure tables and passes a row count of 0.
                     ' NUM_DOC counts header rows only, from 1 in sheet order. A sheet with headers
                     ' A, B and a child of A gives A=1, B=2, and the child gets 1.
                     Dim id = 1
@@ -309,7 +307,7 @@ Namespace BusinessLayer
                                 NewRow("CLAVE_CONCEPTO") = dr("CLAVE_CONCEPTO").ToString.Trim()
                                 NewRow("CONCEPTO") = dr("CONCEPTO").ToString.Trim()
                                 NewRow("TIPO") = dr("TIPO").ToString.Trim()
-                                If Not String.IsNullOrWhiteSpace(dr("EXISTECONCEPTO")) = True Then
+                                If Not String.IsNullOrWhiteSpace(dr("EXISTECONCEPTO").ToString) = True Then
                                     ' A value of 0 gives False and any other integer gives True.
                                     ' Non-numeric text throws. A blank cell leaves the column at
                                     ' its default.
@@ -318,7 +316,7 @@ Namespace BusinessLayer
 
                                 NewRow("EXCLUSIVO_TRABAJADOR") = dr("EXCLUSIVO_TRABAJADOR").ToString.Trim()
                                 NewRow("DOBLE_REFERENCIA") = dr("DOBLE_REFERENCIA").ToString.Trim()
-                                If Not String.IsNullOrWhiteSpace(dr("CONSERVARTODO")) = True Then
+                                If Not String.IsNullOrWhiteSpace(dr("CONSERVARTODO").ToString) = True Then
                                     NewRow("CONSERVARTODO") = Convert.ToBoolean(Convert.ToInt32(dr("CONSERVARTODO")))
                                 End If
                                 dt_bal.Rows.Add(NewRow)
@@ -361,8 +359,8 @@ Namespace BusinessLayer
                             record("TIPO") = dr("TIPO").ToString.Trim()
                             ' Unlike CONSERVAR, a blank OPERACION is stored as False rather than
                             ' left unset. AndAlso keeps the empty value away from Convert.ToInt32.
-                            record("OPERACION") = (Not String.IsNullOrEmpty(dr("OPERACION")) AndAlso Convert.ToBoolean(Convert.ToInt32(dr("OPERACION"))))
-                            If Not String.IsNullOrWhiteSpace(dr("CONSERVAR")) = True Then
+                            record("OPERACION") = (Not String.IsNullOrEmpty(dr("OPERACION").ToString) AndAlso Convert.ToBoolean(Convert.ToInt32(dr("OPERACION"))))
+                            If Not String.IsNullOrWhiteSpace(dr("CONSERVAR").ToString) = True Then
                                 record("CONSERVAR") = Convert.ToBoolean(Convert.ToInt32(dr("CONSERVAR")))
                             End If
 
@@ -372,6 +370,7 @@ Namespace BusinessLayer
 
                         End If
                     Next
+                    dal_book.TrucateBook()
                 End If
 
 

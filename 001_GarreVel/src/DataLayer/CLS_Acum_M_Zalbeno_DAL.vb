@@ -237,7 +237,7 @@ Namespace DataLayer
                     query = My.Resources.Acum_Mensual_Migracion_Zalbeno.ToString(). _
                         Replace("@CLAVE_EMPRESA", RFC.Trim().Replace("'", "''")). _
                         Replace("@YEAR", Year). _
-                        Replace("dbRulesConcepts", HeaderNameRC). _
+                        Replace("dbRulesConcepts ", HeaderNameRC & " "). _
                         Replace("dbRulesConceptsDet", DetailNameRC). _
                         Replace("dbAcum_M_Zalbeno", HeaderName). _
                         Replace("TRABACUM_M_CONSULT", HeaderNameCondicio). _

@@ -16,6 +16,7 @@ Namespace NASA.CONSOFT.Satelites.Facturak.EntityObjects.cfdv3_3
         <XmlAttribute> Public Property Serie As String
         <XmlAttribute> Public Property Folio As String
         <XmlAttribute> Public Property Fecha As String
+        <XmlAttribute> Public Property Sello As String
         <XmlAttribute> Public Property NoCertificado As String
         <XmlAttribute> Public Property SubTotal As Decimal
         <XmlAttribute> Public Property Descuento As Decimal

@@ -29,7 +29,7 @@ Public Class MonitorImportacionTests
     End Function
 
     <Fact>
-    Public Sub AAT_StartImportsTheReceiptsIntoALogRowAndStopMarksItCancelled()
+    Public Sub AAT_StartImportsTheReceiptsIntoALogRowThatStopLeavesAsTheRunEndedIt()
         Configura(1)
         File.WriteAllText(Path.Combine(m_Entrada, "r1.xml"), ImportacionNominaTests.Recibo("UUID-1", "1"))
         File.WriteAllText(Path.Combine(m_Entrada, "r2.xml"), ImportacionNominaTests.Recibo("UUID-2", "2"))
@@ -58,9 +58,23 @@ Public Class MonitorImportacionTests
         Assert.Equal(2, orden(recibos).Rows.Rows.Count)
         Assert.True(recibos < totales AndAlso totales < proceso)
         Assert.Equal(2, orden(totales).Parameters("TotalTrabajadores"))
-        Dim cancelado = Bitacora().Last()
-        Assert.Equal("Proceso cancelado por el usuario", cancelado.Parameters("Estatus"))
-        Assert.Equal(id, cancelado.Parameters("NUM_DOC"))
+        Dim ultimo = Bitacora().Last()
+        Assert.Equal("ERROR", ultimo.Parameters("Estatus"))
+        Assert.Equal(id, ultimo.Parameters("NUM_DOC"))
+    End Sub
+
+    <Fact>
+    Public Sub AAT_AnEmptyInputFolderCancelsTheRunBeforeItHasALogRowToMark()
+        Configura(1)
+
+        Pantalla.Abre("AAT", Sub(f)
+                                 Dim forma = DirectCast(f, xINC300010)
+                                 forma.BarButtonItemStart.PerformClick()
+                                 Pantalla.Espera(Function() Bitacora().Any() AndAlso forma.BarButtonItemStart.Enabled)
+                                 Pantalla.Procesa()
+                             End Sub)
+
+        Assert.DoesNotContain(Bitacora(), Function(c) (-1).Equals(c.Parameters("NUM_DOC")) OrElse "Proceso cancelado por el usuario".Equals(c.Parameters("Estatus")))
     End Sub
 
     <Fact>

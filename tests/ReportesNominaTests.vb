@@ -154,6 +154,34 @@ Public Class ReportesNominaTests
     End Sub
 
     <Fact>
+    Public Sub ReportScreens_ShowWhyAQueryCannotStartInsteadOfDroppingItOrEndingTheProgram()
+        SqlHelper.Answers("AS Anio") = Tabla({"Anio"})
+        SqlHelper.Answers("FROM dbInvertConfig") = Tabla({"NUM_DOC", "Origin", "TypeImport"}, {1, "XML", "DETALLE"})
+        Pantalla.Abre("AAP", Sub(f) DirectCast(f, xINC250010).BarButtonItemVerify.PerformClick())
+        Pantalla.Abre("AAK", Sub(f) DirectCast(f, xINC190010).BarButtonItem1.PerformClick())
+        Pantalla.Abre("AAM", Sub(f)
+                                 Dim forma = DirectCast(f, xINC210010)
+                                 forma.ComboBoxEditYear.SelectedIndex = 0
+                                 forma.BarButtonItemVerificar.PerformClick()
+                             End Sub)
+        Pantalla.Abre("AAQ", Sub(f)
+                                 Dim forma = DirectCast(f, xINC270010)
+                                 forma.ComboBoxEditYear.Text = "dos mil"
+                                 forma.BarButtonItemConsultar.PerformClick()
+                             End Sub)
+        Pantalla.Abre("AAU", Sub(f)
+                                 Dim forma = DirectCast(f, xINC310010)
+                                 forma.DateEditStart.EditValue = Nothing
+                                 forma.BarButtonItemConsultar.PerformClick()
+                             End Sub)
+        Dim vistos = Mensajes()
+        Assert.Equal(5, vistos.Count)
+        Assert.All(vistos.Take(3), Sub(m) Assert.Contains("""No existe año de importación""", m))
+        Assert.Contains("""dos mil""", vistos(3))
+        Assert.StartsWith("GetData:", vistos(4))
+    End Sub
+
+    <Fact>
     Public Sub AAU_WithTheSatCatalogueConfiguredReportsBySatKeyForTheDates()
         Dim config = Tabla({"NUM_DOC", "Origin", "TypeImport"}, {1, "XML", "CATALOGOSAT"})
         SqlHelper.Answers("FROM dbInvertConfig") = config

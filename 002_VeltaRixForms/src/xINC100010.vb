@@ -44,7 +44,7 @@ Public Class xINC100010
     Private Sub ComboBoxEditOrigin_SelectedValueChanged(sender As Object, e As EventArgs) Handles ComboBoxEditOrigin.SelectedValueChanged
         Try
             Dim Control As ComboBoxEdit = DirectCast(sender, ComboBoxEdit)
-            Dim vOrigen As String = Control.SelectedText
+            Dim vOrigen As String = Control.Text
             CheckEditProcessAutomatic.Enabled = True
             ' XML reads from folders, so the project is disabled. With automatic import, year and
             ' month are locked and moving is forced on.
@@ -399,8 +399,9 @@ Public Class xINC100010
                     End If
 
                 Case Else
-                    ' The placeholder text "Ingrese un proyecto" counts as no project.
-                    If Not String.IsNullOrEmpty(ButtonEditIdProyect.Text) AndAlso ButtonEditIdProyect.Text <> "Ingrese un proyecto" Then
+                    ' The placeholder texts "Ingrese un proyecto" and "Debe de ingresa un proyecto"
+                    ' count as no project.
+                    If Not String.IsNullOrEmpty(ButtonEditIdProyect.Text) AndAlso ButtonEditIdProyect.Text <> "Ingrese un proyecto" AndAlso ButtonEditIdProyect.Text <> "Debe de ingresa un proyecto" Then
                         Dim gmaestra As New CLS_gMaestra_BAL
                         Dim dtMaestro As New DataTable
                         Dim Existe As Boolean = False

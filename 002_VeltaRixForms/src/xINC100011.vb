@@ -33,7 +33,7 @@ Public Class xINC100011
     Private Sub ComboBoxEditOrigin_SelectedValueChanged(sender As Object, e As EventArgs) Handles ComboBoxEditOrigin.SelectedValueChanged
         Try
             Dim comboBox As DevExpress.XtraEditors.ComboBoxEdit = DirectCast(sender, DevExpress.XtraEditors.ComboBoxEdit)
-            Dim text As String = comboBox.SelectedText
+            Dim text As String = comboBox.Text
             ' XML reads from folders, so the project is disabled. Any other origin uses the
             ' project and clears and locks the folder options.
             If text.Equals("XML") Then

@@ -85,8 +85,12 @@ Public Class xINC190010
             Dim Empresa As CLS_DatosEmpresasInfo = EmpresaBall.GetEntity(cve153)
 
             ' The lambda captures this click's company and year, so the run keeps them even if the
-            ' combos change while it works. Progress comes back only through CallBack events.
-            CallBack.RunMethod(New Thread(Sub() ConceptosVSBAL.LoadDetalleVisorNomina(CallBack, Empresa.RFC, CInt(FY))))
+            ' combos change while it works. Progress comes back only through CallBack events. Both
+            ' are read here, so a missing company or the placeholder year of a company with no
+            ' imports is shown below instead of failing on the worker thread.
+            Dim RFC As String = Empresa.RFC
+            Dim Anio As Integer = CInt(FY)
+            CallBack.RunMethod(New Thread(Sub() ConceptosVSBAL.LoadDetalleVisorNomina(CallBack, RFC, Anio)))
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)

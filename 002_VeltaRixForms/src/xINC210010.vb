@@ -88,16 +88,21 @@ Public Class xINC210010
         Dim dEmpresa() As String
         Dim RFC As String = String.Empty
         Dim Bussines As String = String.Empty
-        ' CInt throws when the text is not a number, such as the placeholder shown for a company
-        ' with no import year.
-        Periodo = CInt(Me.ComboBoxEditYear.Text)
-        Empresa = Me.ComboBoxEditBusiness.Text
-        ' The first segment of "key - name" is the company key.
-        dEmpresa = Empresa.Split("-"c)
-        Bussines = dEmpresa(0).Trim
-        Dim EmpresaInfo As GarreVel.EntityObjects.CLS_DatosEmpresasInfo = Me.EmpresaBall.GetEntity(Bussines)
-        ' The RFC and year are read here on the UI thread and captured by the lambda.
-        Me.CallBack.RunMethod(New Thread(Sub() Me.LoadData(EmpresaInfo.RFC, Periodo)))
+        Try
+            ' CInt throws when the text is not a number, such as the placeholder shown for a
+            ' company with no import year; the message below shows it.
+            Periodo = CInt(Me.ComboBoxEditYear.Text)
+            Empresa = Me.ComboBoxEditBusiness.Text
+            ' The first segment of "key - name" is the company key.
+            dEmpresa = Empresa.Split("-"c)
+            Bussines = dEmpresa(0).Trim
+            Dim EmpresaInfo As GarreVel.EntityObjects.CLS_DatosEmpresasInfo = Me.EmpresaBall.GetEntity(Bussines)
+            ' The RFC and year are read here on the UI thread and captured by the lambda.
+            RFC = EmpresaInfo.RFC
+            Me.CallBack.RunMethod(New Thread(Sub() Me.LoadData(RFC, Periodo)))
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub CallBack_GralCallBack(sender As Object, e As NASA.PROCNASA.BackgroundTask.CLS_BackgroundResponse)

@@ -73,14 +73,15 @@ Public Class xINC250010
             Business2 = Business.Split("-")
             RFC = Business2(0).Trim
             EmpresaInfo = EmpresaBall.GetEntity(RFC)
+            RFC = EmpresaInfo.RFC
 
             ReportBall = New GarreVel.BusinessLayer.CLS_ReporteNominaBAL
             ' The query runs on its own thread, and its results come back only through
             ' CallBack_GralCallBack, one step at a time.
-            CallBack.RunMethod(New System.Threading.Thread(Sub() ReportBall.GetImportCatalog(CallBack, EmpresaInfo.RFC, Year)))
+            CallBack.RunMethod(New System.Threading.Thread(Sub() ReportBall.GetImportCatalog(CallBack, RFC, Year)))
 
         Catch ex As Exception
-
+            MessageBox.Show($"GetData:{ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -109,6 +110,7 @@ Public Class xINC250010
     End Sub
 
     Private Sub BarButtonItemExportExcel_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemExportExcel.ItemClick
+        If Not bEnableEvents Then Exit Sub
         Try
             If bEnableEvents Then
                 bEnableEvents = False
@@ -128,6 +130,7 @@ Public Class xINC250010
     End Sub
 
     Private Sub BarButtonItemExportExcelDetail_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemExportExcelDetail.ItemClick
+        If Not bEnableEvents Then Exit Sub
         Try
             If bEnableEvents Then
                 bEnableEvents = False

@@ -86,15 +86,15 @@ Public Class xINC270010
             ' "A01".
             listadoid = texto.Split("-"c)
             id = listadoid(0).Trim
-            Dim rfc = EmpresaBall.GetEntity(id)
+            Dim rfc = EmpresaBall.GetEntity(id).RFC
 
             SubsidioEmpleadoBall = New CLS_EmpleadosSubsidio_BAL
 
             ' The query runs on its own thread and returns nothing here. Rows only reach the grid
             ' through the LOADDATA step of CallBack_GralCallBack.
-            CallBack.RunMethod(New Threading.Thread(Sub() SubsidioEmpleadoBall.GetImportSubsidio(CallBack, rfc.RFC, Year)))
+            CallBack.RunMethod(New Threading.Thread(Sub() SubsidioEmpleadoBall.GetImportSubsidio(CallBack, rfc, Year)))
         Catch ex As Exception
-
+            MessageBox.Show($"GetData:{ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -126,6 +126,7 @@ Public Class xINC270010
     End Sub
 
     Private Sub BarButtonItemExportarExcel_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemExportarExcel.ItemClick
+        If Not bEnableEvents Then Exit Sub
         Try
             If bEnableEvents Then
                 bEnableEvents = False
@@ -147,6 +148,7 @@ Public Class xINC270010
     End Sub
 
     Private Sub BarButtonItemVerxml_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemVerxml.ItemClick
+        If Not bEnableEvents Then Exit Sub
         Try
             If bEnableEvents Then
                 bEnableEvents = False

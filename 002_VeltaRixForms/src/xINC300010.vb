@@ -389,11 +389,13 @@ Public Class xINC300010
             Processing = False
             CallBack.CancelTask()
             'Se actualiza el estatus a Cancelado.
-            If Not (IdBitacora <> -1 OrElse Not String.IsNullOrEmpty(EstatusBitacora)) OrElse Not EstatusBitacora.Equals("OK") Then
+            ' Only a log row saved by this run that has not ended yet is marked.
+            If IdBitacora <> -1 AndAlso String.IsNullOrEmpty(EstatusBitacora) Then
                 BitacoraINFO.Id = IdBitacora
                 BitacoraINFO.Estatus = "Proceso cancelado por el usuario"
                 BitacoraBAL.Save(BitacoraINFO)
-                GridControlImportAutomatic.DataSource = BitacoraBAL.GetBitacoraALL
+                ' Through the callback, so the grid is set on the screen's thread.
+                CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "LOADBITACORA", .TableValue = BitacoraBAL.GetBitacoraALL})
             End If
         End If
     End Sub
@@ -414,7 +416,7 @@ Public Class xINC300010
             Dim Percentageprocess As Double = (100 * Percentage / Math.Max(1, CountRows))
             FilaSeleccionada.BeginEdit()
             FilaSeleccionada("Progreso") = Convert.ToInt32(Math.Round(Percentageprocess))
-            FilaSeleccionada.BeginEdit()
+            FilaSeleccionada.EndEdit()
             BitacoraINFO.Id = IdBitacora
             BitacoraINFO.Progreso = Percentageprocess
             BitacoraBAL.Save(BitacoraINFO)

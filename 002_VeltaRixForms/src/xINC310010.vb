@@ -86,12 +86,13 @@ Public Class xINC310010
             ' The key is the text before the first hyphen of the "code - name" item built in
             ' LoadBusiness, so a code must not contain a hyphen.
             EmpresasInfo = EmpresaBall.GetEntity(StrKeyBusiness)
+            Dim RFC As String = EmpresasInfo.RFC
             Dim LocBussiness As New CLS_ReporteNominaBAL()
             ' Inputs are read from the controls on the UI thread before the worker starts. The
             ' worker reports back only through CallBack events.
-            CallBack.RunMethod(New Threading.Thread(Sub() LocBussiness.GetCatalogoSatORCatalogoN(CallBack, EmpresasInfo.RFC, StrStartDate, StrEndDate, StrViewBy)))
+            CallBack.RunMethod(New Threading.Thread(Sub() LocBussiness.GetCatalogoSatORCatalogoN(CallBack, RFC, StrStartDate, StrEndDate, StrViewBy)))
         Catch ex As Exception
-
+            MessageBox.Show($"GetData:{ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -144,6 +145,7 @@ Public Class xINC310010
     End Sub
 
     Private Sub BarButtonItemExportar_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItemExportar.ItemClick
+        If Not bEnableEvents Then Exit Sub
         Try
             If bEnableEvents Then
                 bEnableEvents = False

@@ -359,7 +359,7 @@ Namespace BusinessLayer
                             If Not String.IsNullOrWhiteSpace(dtFiles.Rows(i)("FECHACANCELADO").ToString()) Then
                                 Dim FechaCancelada As DateTime = DateTime.Now
                                 DateTime.TryParse(dtFiles.Rows(i)("FECHACANCELADO"), FechaCancelada)
-                                newrow("FechaCancelacion") = FechaCancelada.ToString("yyyy-MM-dd HH:mm")
+                                newrowXml("FechaCancelacion") = FechaCancelada.ToString("yyyy-MM-dd HH:mm")
                             End If
                             NominaXml.AddRow(newrowXml)
 

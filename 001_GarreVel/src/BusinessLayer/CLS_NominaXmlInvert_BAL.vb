@@ -24,7 +24,8 @@ Namespace BusinessLayer
                 "EmisorRFC,RFC del emisor,Texto,13,0,E",
                 "UUID,UUID,Texto,40,0,E",
                 "XmlSat,XML,Texto,0,0,E",
-                "Cancelado,Cancelado,Numero,0,0,E"})
+                "Cancelado,Cancelado,Numero,0,0,E",
+                "FechaCancelacion,Fecha de cancelación,Fecha,0,0,E"})
         End Function
 
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure

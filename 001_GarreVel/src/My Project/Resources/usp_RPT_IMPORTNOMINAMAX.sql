@@ -121,10 +121,10 @@ BEGIN
         SELECT @Bloque = CVE_BLOQ FROM DBMAESTRA WHERE TAB_ENC = 'dbNominaXmlINV';
         INSERT INTO dbNominaXmlINV (
             CVE_BLOQ, NUM_DOC, FHA_ALTA, USUARIO, IdReciboNomina, EmisorRFC, UUID, XmlSat,
-            Cancelado)
+            Cancelado, FechaCancelacion)
         SELECT
             @Bloque, @Base + ROW_NUMBER() OVER (ORDER BY S.NUM_DOC), S.FHA_ALTA, S.USUARIO,
-            P.Nuevo, S.EmisorRFC, S.UUID, S.XmlSat, S.Cancelado
+            P.Nuevo, S.EmisorRFC, S.UUID, S.XmlSat, S.Cancelado, S.FechaCancelacion
         FROM dbNominaXml S
         INNER JOIN #Recibos P ON P.Anterior = S.IdReciboNomina;
         UPDATE DBCONF_BLOQ SET FOL_ACT = (SELECT ISNULL(MAX(NUM_DOC), 0) + 1 FROM dbNominaXmlINV) WHERE CVE_BLOQ = @Bloque;

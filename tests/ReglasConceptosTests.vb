@@ -61,7 +61,7 @@ Public Class ReglasConceptosTests
             datos.Tables(0).Rows(2)(columna) = DBNull.Value
         Next
 
-        ConCultura("es-MX", Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos))
+        Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos)
 
         Assert.Equal({"1 P001"}, Copiados("dbRulesConcepts"))
         Assert.Equal({"1 001", "1 P001"}, Copiados("dbRulesConceptsDet"))
@@ -72,8 +72,7 @@ Public Class ReglasConceptosTests
     Public Sub SaveRegla_KeepsTheStoredRulesWhenAChildHasNoParent()
         Dim datos = Hoja({"P001", "Sueldo", "P", ""}, {"002", "ISR", "D", "D001"})
 
-        Dim ex As Exception = Nothing
-        ConCultura("es-MX", Sub() ex = Record.Exception(Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos)))
+        Dim ex = Record.Exception(Sub() Call New CLS_ReglasConceptos_Zalbeno_BAL().SaveRegla(datos))
 
         Assert.StartsWith("CLS_ReglasConceptos_Zalbeno_BAL:", ex.Message)
         Assert.DoesNotContain(SqlHelper.Calls, Function(c) c.Kind = "BulkCopy" OrElse c.Text.StartsWith("TRUNCATE"))

@@ -180,27 +180,27 @@ Public Class ImportacionNominaTests
     End Sub
 
     <Fact>
-    Public Sub ExectStoredMigration_Xml_FinishesWhenTheProcedureAnswersOne()
+    Public Sub ExecStoredMigration_Xml_FinishesWhenTheProcedureAnswersOne()
         Configura(m_Entrada)
         SqlHelper.Answers("usp_RPT_IMPORTNOMINAMAX") = Respuesta("1")
-        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ExectStoredMigration(cb))
+        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ExecStoredMigration(cb))
         Assert.Equal("FINISHED", eventos.Last().StepCustom)
         Assert.Contains(SqlHelper.Calls, Function(c) c.Kind = "NonQuery" AndAlso c.Text.StartsWith("TRUNCATE TABLE [dbReciboNomina];"))
 
         SqlHelper.Answers("usp_RPT_IMPORTNOMINAMAX") = Respuesta("Conversion failed")
-        eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ExectStoredMigration(cb))
+        eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ExecStoredMigration(cb))
         Assert.Equal("ERRORIMPORT", eventos.Last().StepCustom)
         Assert.Equal("Conversion failed", eventos.Last().MssgError)
     End Sub
 
     <Fact>
-    Public Sub ExectStoredMigration_Acumulados_RunsTheProcedureOfTheChoiceAndReportsItsAnswer()
+    Public Sub ExecStoredMigration_Acumulados_RunsTheProcedureOfTheChoiceAndReportsItsAnswer()
         SqlHelper.Answers("usp_RPT_IMPORTACUMULADOSNOMINA") = Respuesta("1")
         SqlHelper.Answers("usp_RPT_IMPORTACUMULADOSNOMINASINRFC") = Respuesta("No existe el trabajador")
         SqlHelper.Answers("usp_RPT_CANCELTRABACUM") = Respuesta("1")
         Dim Ejecuta = Function(PorRFC As Boolean, Cancela As Boolean)
                           SqlHelper.Calls.Clear()
-                          Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportCatalogoNomina_BAL().ExectStoredMigration(cb, PorRFC, Cancela))
+                          Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportCatalogoNomina_BAL().ExecStoredMigration(cb, PorRFC, Cancela))
                           Dim procedimiento = SqlHelper.Calls.Single(Function(c) c.Kind = "Procedure").Text
                           Return $"{procedimiento}:{eventos.Last().StepCustom}:{eventos.Last().MssgError}"
                       End Function

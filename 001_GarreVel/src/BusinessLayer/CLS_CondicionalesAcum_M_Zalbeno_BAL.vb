@@ -45,7 +45,7 @@ Namespace BusinessLayer
                     Where(Function(c) c <> String.Empty).Distinct().ToList()
 
                 Dim oDAL As New CLS_CondicionalesAcum_M_Zalbeno_DAL()
-                oDAL.TrucateBook()
+                oDAL.TruncateBook()
                 For Each Clave As String In Claves
                     oDAL.Insert(New CLS_CondicionalesAcum_M_Zalbeno_INFO With {.Condicional = Clave})
                 Next

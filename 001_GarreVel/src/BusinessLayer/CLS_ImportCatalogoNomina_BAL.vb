@@ -20,7 +20,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
     ''' Only loads the file and checks that a sheet named Hoja1 exists. Failures are reported as an
     ''' ERROR event rather than thrown.
     ''' </summary>
-    Sub Preparee(ByVal CallBack As CLS_BackgroundCallBack, ByVal Path As String)
+    Sub VerificaHoja(ByVal CallBack As CLS_BackgroundCallBack, ByVal Path As String)
         Try
             Dim DTNext As New CLS_BackgroundResponseInfo
             DTNext.StepCustom = "OPENSPLASIMA"
@@ -28,10 +28,10 @@ Public Class CLS_ImportCatalogoNomina_BAL
             DTNext.MssgDet = "Este proceso puede demorar varios minutos."
             CallBack.FireEvent(DTNext)
 
-            Dim Datset As DataSet = Me.GetDataToExcel(Path)
+            Dim dsExcel As DataSet = Me.GetDataToExcel(Path)
             Dim DTable As DataTable
-            If Datset.Tables.Contains("Hoja1") Then
-                DTable = Datset.Tables("Hoja1")
+            If dsExcel.Tables.Contains("Hoja1") Then
+                DTable = dsExcel.Tables("Hoja1")
             Else
                 Dim DT As New CLS_BackgroundResponseInfo
                 DT.StepCustom = "ERROR"
@@ -126,9 +126,9 @@ Public Class CLS_ImportCatalogoNomina_BAL
                 "NOVIEMBRE",
                 "DICIEMBRE"}
 
-                For Each colNamem As String In Cols
-                    If Not Data.Columns.Contains(colNamem) Then
-                        Throw New Exception($"La estructura de la hoja no es correcta: Columna {colNamem}")
+                For Each colName As String In Cols
+                    If Not Data.Columns.Contains(colName) Then
+                        Throw New Exception($"La estructura de la hoja no es correcta: Columna {colName}")
                     End If
                 Next
 
@@ -148,7 +148,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
             End If
 
             ' Loading must finish before validation, because ValidaData reads the staged rows.
-            CodTrab = InsertAcumMaxivo(CallBack, Data)
+            CodTrab = InsertAcumMasivo(CallBack, Data)
             dt = ValidaData(ByRFC)
 
             Dim DT2 As New CLS_BackgroundResponseInfo
@@ -170,30 +170,30 @@ Public Class CLS_ImportCatalogoNomina_BAL
     ''' Stages every source row into the TrabAcumuladosNomina book and returns the 0-based index of
     ''' the last row visited, or 0 for an empty table.
     ''' </summary>
-    Function InsertAcumMaxivo(ByVal CallBack As CLS_BackgroundCallBack, ByVal Data As DataTable) As Integer
+    Function InsertAcumMasivo(ByVal CallBack As CLS_BackgroundCallBack, ByVal Data As DataTable) As Integer
         Try
-            Dim lineDad As Integer = 0
+            Dim ultimaLinea As Integer = 0
             ' The staging area is emptied first so that validation only sees the rows of this
             ' load.
             TruncateBookAcum()
-            Dim DAO = New CLS_StructureBook_BAL()
+            Dim ImportBal = New CLS_StructureBook_BAL()
 
             Dim StructureBook As New List(Of CLS_StructureBook_BAL)
             StructureBook.Add(New CLS_StructureBook_BAL("TrabAcumuladosNomina", 1))
 
             Dim AcumDataToImportStructure As CLS_StructureBook_BAL = StructureBook.Find(Function(item) item.BookName = "TrabAcumuladosNomina")
 
-            Dim Deducc As DataRow
-            Dim Percep As DataRow
-            Dim ContDeduc As Integer = 0
-            Dim importeMayor As Decimal = 0.0
+            Dim Renglon As DataRow
+            Dim Contrapartida As DataRow
+            Dim ContNegativos As Integer = 0
+            Dim importe As Decimal = 0.0
             Dim ColValue As String
             Dim Codconc As String
             ColValue = String.Empty
             Codconc = String.Empty
 
             For i As Integer = 0 To Data.Rows.Count - 1
-                lineDad = i
+                ultimaLinea = i
                 ' One PROCESS event is fired per source row, numbered from 1, including rows that
                 ' are skipped.
                 CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "PROCESS", .IntValue = i + 1})
@@ -208,20 +208,20 @@ Public Class CLS_ImportCatalogoNomina_BAL
                     Continue For
                 End If
 
-                ContDeduc = 0
+                ContNegativos = 0
                 'DDC
-                Deducc = AcumDataToImportStructure.Data.NewRow
-                Percep = AcumDataToImportStructure.Data.NewRow
+                Renglon = AcumDataToImportStructure.Data.NewRow
+                Contrapartida = AcumDataToImportStructure.Data.NewRow
 
                 If Data.Columns.Contains("TIPO") Then
-                    Deducc("TIPO") = Data.Rows(i)("TIPO").ToString.Trim.ToUpper
+                    Renglon("TIPO") = Data.Rows(i)("TIPO").ToString.Trim.ToUpper
                 Else
                     ' The type defaults to N only when a caller-supplied table has no TIPO column.
                     ' Sheets read from a file always have it after the column check.
-                    Deducc("TIPO") = "N"
+                    Renglon("TIPO") = "N"
                 End If
 
-                ColValue = Deducc("TIPO")
+                ColValue = Renglon("TIPO")
 
                 Codconc = String.Empty
                 Codconc = Data.Rows(i)("CLAVE_CONCEPTO").ToString.Trim
@@ -230,23 +230,23 @@ Public Class CLS_ImportCatalogoNomina_BAL
                 If Codconc.ToString.Trim.Length = 2 Then
                     Codconc = Codconc.Trim.PadLeft(3, "0")
                 End If
-                Deducc("CLAVE_TRABAJADOR") = Data.Rows(i)("CLAVE_TRABAJADOR").ToString.Trim.ToUpper
-                Deducc("RFC_TRABAJADOR") = Data.Rows(i)("RFC_TRABAJADOR").ToString.Trim.ToUpper
-                Deducc("EMPRESA") = Data.Rows(i)("EMPRESA").ToString.Trim.ToUpper
-                Deducc("ANIO") = Data.Rows(i)("ANIO").ToString.Trim.ToUpper
-                Deducc("CLAVE_CONCEPTO") = Codconc
-                Deducc("ENERO") = 0
-                Deducc("FEBRERO") = 0
-                Deducc("MARZO") = 0
-                Deducc("ABRIL") = 0
-                Deducc("MAYO") = 0
-                Deducc("JUNIO") = 0
-                Deducc("JULIO") = 0
-                Deducc("AGOSTO") = 0
-                Deducc("SEPTIEMBRE") = 0
-                Deducc("OCTUBRE") = 0
-                Deducc("NOVIEMBRE") = 0
-                Deducc("DICIEMBRE") = 0
+                Renglon("CLAVE_TRABAJADOR") = Data.Rows(i)("CLAVE_TRABAJADOR").ToString.Trim.ToUpper
+                Renglon("RFC_TRABAJADOR") = Data.Rows(i)("RFC_TRABAJADOR").ToString.Trim.ToUpper
+                Renglon("EMPRESA") = Data.Rows(i)("EMPRESA").ToString.Trim.ToUpper
+                Renglon("ANIO") = Data.Rows(i)("ANIO").ToString.Trim.ToUpper
+                Renglon("CLAVE_CONCEPTO") = Codconc
+                Renglon("ENERO") = 0
+                Renglon("FEBRERO") = 0
+                Renglon("MARZO") = 0
+                Renglon("ABRIL") = 0
+                Renglon("MAYO") = 0
+                Renglon("JUNIO") = 0
+                Renglon("JULIO") = 0
+                Renglon("AGOSTO") = 0
+                Renglon("SEPTIEMBRE") = 0
+                Renglon("OCTUBRE") = 0
+                Renglon("NOVIEMBRE") = 0
+                Renglon("DICIEMBRE") = 0
 
                 ' Type C rows never get a counter-entry row, so all their amounts stay on the main
                 ' row.
@@ -254,195 +254,195 @@ Public Class CLS_ImportCatalogoNomina_BAL
 
                     ' The counter-entry row takes the opposite type. A P row gets a D counterpart,
                     ' and every other type, including D and N, gets a P counterpart.
-                    Percep("TIPO") = IIf(ColValue.Equals("P"), "D", "P")
-                    Percep("CLAVE_TRABAJADOR") = Data.Rows(i)("CLAVE_TRABAJADOR").ToString.Trim.ToUpper
-                    Percep("RFC_TRABAJADOR") = Data.Rows(i)("RFC_TRABAJADOR").ToString.Trim.ToUpper
-                    Percep("EMPRESA") = Data.Rows(i)("EMPRESA").ToString.Trim.ToUpper
-                    Percep("ANIO") = Data.Rows(i)("ANIO").ToString.Trim.ToUpper
-                    Percep("CLAVE_CONCEPTO") = Codconc
-                    Percep("ENERO") = 0
-                    Percep("FEBRERO") = 0
-                    Percep("MARZO") = 0
-                    Percep("ABRIL") = 0
-                    Percep("MAYO") = 0
-                    Percep("JUNIO") = 0
-                    Percep("JULIO") = 0
-                    Percep("AGOSTO") = 0
-                    Percep("SEPTIEMBRE") = 0
-                    Percep("OCTUBRE") = 0
-                    Percep("NOVIEMBRE") = 0
-                    Percep("DICIEMBRE") = 0
+                    Contrapartida("TIPO") = IIf(ColValue.Equals("P"), "D", "P")
+                    Contrapartida("CLAVE_TRABAJADOR") = Data.Rows(i)("CLAVE_TRABAJADOR").ToString.Trim.ToUpper
+                    Contrapartida("RFC_TRABAJADOR") = Data.Rows(i)("RFC_TRABAJADOR").ToString.Trim.ToUpper
+                    Contrapartida("EMPRESA") = Data.Rows(i)("EMPRESA").ToString.Trim.ToUpper
+                    Contrapartida("ANIO") = Data.Rows(i)("ANIO").ToString.Trim.ToUpper
+                    Contrapartida("CLAVE_CONCEPTO") = Codconc
+                    Contrapartida("ENERO") = 0
+                    Contrapartida("FEBRERO") = 0
+                    Contrapartida("MARZO") = 0
+                    Contrapartida("ABRIL") = 0
+                    Contrapartida("MAYO") = 0
+                    Contrapartida("JUNIO") = 0
+                    Contrapartida("JULIO") = 0
+                    Contrapartida("AGOSTO") = 0
+                    Contrapartida("SEPTIEMBRE") = 0
+                    Contrapartida("OCTUBRE") = 0
+                    Contrapartida("NOVIEMBRE") = 0
+                    Contrapartida("DICIEMBRE") = 0
 
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("ENERO"))
+                importe = ConvertValue(Data.Rows(i)("ENERO"))
                 If Not ColValue.Equals("C") Then
 
                     ' A negative month moves to the counter-entry row as a positive amount and
                     ' leaves 0 on the main row. For example, TIPO P with ENERO -100.50 and FEBRERO
                     ' 200 stages a P row with ENERO 0 and FEBRERO 200, plus a D row with ENERO
                     ' 100.50.
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("ENERO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("ENERO") = importe * (-1)
                     Else
-                        Deducc("ENERO") = importeMayor
+                        Renglon("ENERO") = importe
                     End If
                 Else
-                    Deducc("ENERO") = importeMayor
-                    If importeMayor < 0 Then
-                        Deducc("ENERO") = importeMayor * (-1)
+                    Renglon("ENERO") = importe
+                    If importe < 0 Then
+                        Renglon("ENERO") = importe * (-1)
                     End If
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("FEBRERO"))
+                importe = ConvertValue(Data.Rows(i)("FEBRERO"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("FEBRERO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("FEBRERO") = importe * (-1)
                     Else
-                        Deducc("FEBRERO") = importeMayor
+                        Renglon("FEBRERO") = importe
                     End If
                 Else
-                    Deducc("FEBRERO") = importeMayor
+                    Renglon("FEBRERO") = importe
 
-                    If importeMayor < 0 Then
-                        Deducc("FEBRERO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        Renglon("FEBRERO") = importe * (-1)
                     End If
 
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("MARZO"))
+                importe = ConvertValue(Data.Rows(i)("MARZO"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("MARZO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("MARZO") = importe * (-1)
                     Else
-                        Deducc("MARZO") = importeMayor
+                        Renglon("MARZO") = importe
                     End If
                 Else
-                    If importeMayor < 0 Then
-                        Deducc("MARZO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        Renglon("MARZO") = importe * (-1)
                     Else
-                        Deducc("MARZO") = importeMayor
+                        Renglon("MARZO") = importe
                     End If
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("ABRIL"))
+                importe = ConvertValue(Data.Rows(i)("ABRIL"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("ABRIL") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("ABRIL") = importe * (-1)
                     Else
-                        Deducc("ABRIL") = importeMayor
+                        Renglon("ABRIL") = importe
                     End If
                 Else
-                    Deducc("ABRIL") = Math.Abs(importeMayor)
+                    Renglon("ABRIL") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("MAYO"))
+                importe = ConvertValue(Data.Rows(i)("MAYO"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("MAYO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("MAYO") = importe * (-1)
                     Else
-                        Deducc("MAYO") = importeMayor
+                        Renglon("MAYO") = importe
                     End If
                 Else
-                    Deducc("MAYO") = Math.Abs(importeMayor)
+                    Renglon("MAYO") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("JUNIO"))
+                importe = ConvertValue(Data.Rows(i)("JUNIO"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("JUNIO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("JUNIO") = importe * (-1)
                     Else
-                        Deducc("JUNIO") = importeMayor
+                        Renglon("JUNIO") = importe
                     End If
                 Else
-                    Deducc("JUNIO") = Math.Abs(importeMayor)
+                    Renglon("JUNIO") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("JULIO"))
+                importe = ConvertValue(Data.Rows(i)("JULIO"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("JULIO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("JULIO") = importe * (-1)
                     Else
-                        Deducc("JULIO") = importeMayor
+                        Renglon("JULIO") = importe
                     End If
                 Else
-                    Deducc("JULIO") = Math.Abs(importeMayor)
+                    Renglon("JULIO") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("AGOSTO"))
+                importe = ConvertValue(Data.Rows(i)("AGOSTO"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("AGOSTO") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("AGOSTO") = importe * (-1)
                     Else
-                        Deducc("AGOSTO") = importeMayor
+                        Renglon("AGOSTO") = importe
                     End If
                 Else
-                    Deducc("AGOSTO") = Math.Abs(importeMayor)
+                    Renglon("AGOSTO") = Math.Abs(importe)
                 End If
 
 
-                importeMayor = ConvertValue(Data.Rows(i)("SEPTIEMBRE"))
+                importe = ConvertValue(Data.Rows(i)("SEPTIEMBRE"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("SEPTIEMBRE") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("SEPTIEMBRE") = importe * (-1)
                     Else
-                        Deducc("SEPTIEMBRE") = importeMayor
+                        Renglon("SEPTIEMBRE") = importe
                     End If
                 Else
-                    Deducc("SEPTIEMBRE") = Math.Abs(importeMayor)
+                    Renglon("SEPTIEMBRE") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("OCTUBRE"))
+                importe = ConvertValue(Data.Rows(i)("OCTUBRE"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("OCTUBRE") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("OCTUBRE") = importe * (-1)
                     Else
-                        Deducc("OCTUBRE") = importeMayor
+                        Renglon("OCTUBRE") = importe
                     End If
                 Else
-                    Deducc("OCTUBRE") = Math.Abs(importeMayor)
+                    Renglon("OCTUBRE") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("NOVIEMBRE"))
+                importe = ConvertValue(Data.Rows(i)("NOVIEMBRE"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("NOVIEMBRE") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("NOVIEMBRE") = importe * (-1)
                     Else
-                        Deducc("NOVIEMBRE") = importeMayor
+                        Renglon("NOVIEMBRE") = importe
                     End If
                 Else
-                    Deducc("NOVIEMBRE") = Math.Abs(importeMayor)
+                    Renglon("NOVIEMBRE") = Math.Abs(importe)
                 End If
 
-                importeMayor = ConvertValue(Data.Rows(i)("DICIEMBRE"))
+                importe = ConvertValue(Data.Rows(i)("DICIEMBRE"))
                 If Not ColValue.Equals("C") Then
-                    If importeMayor < 0 Then
-                        ContDeduc += 1
-                        Percep("DICIEMBRE") = importeMayor * (-1)
+                    If importe < 0 Then
+                        ContNegativos += 1
+                        Contrapartida("DICIEMBRE") = importe * (-1)
                     Else
-                        Deducc("DICIEMBRE") = importeMayor
+                        Renglon("DICIEMBRE") = importe
                     End If
                 Else
-                    Deducc("DICIEMBRE") = Math.Abs(importeMayor)
+                    Renglon("DICIEMBRE") = Math.Abs(importe)
                 End If
 
 
-                AcumDataToImportStructure.AddRow(Deducc)
+                AcumDataToImportStructure.AddRow(Renglon)
                 ' The counter-entry row is staged only when at least one month was negative. A row
                 ' with no negatives yields one staged row; otherwise it yields two.
-                If ContDeduc > 0 Then
-                    AcumDataToImportStructure.AddRow(Percep)
+                If ContNegativos > 0 Then
+                    AcumDataToImportStructure.AddRow(Contrapartida)
                 End If
 
 
@@ -450,21 +450,21 @@ Public Class CLS_ImportCatalogoNomina_BAL
                 ' so those rows are not sent again. Whatever remains goes in the insert after the
                 ' loop.
                 If AcumDataToImportStructure.Data.Rows.Count = 1000 Then
-                    DAO.InsertBook(StructureBook)
+                    ImportBal.InsertBook(StructureBook)
                     AcumDataToImportStructure = StructureBook.Find(Function(it) it.BookName = "TrabAcumuladosNomina")
                     AcumDataToImportStructure.Data.Clear()
 
                 End If
 
             Next
-            DAO.InsertBook(StructureBook)
-            Return lineDad
+            ImportBal.InsertBook(StructureBook)
+            Return ultimaLinea
         Catch ex As Exception
             Throw New Exception(ex.Message)
         End Try
     End Function
 
-    Sub ExectStoredMigration(ByVal CallBack As CLS_BackgroundCallBack, ByVal ByRFC As Boolean, ByVal CancelAcum As Boolean)
+    Sub ExecStoredMigration(ByVal CallBack As CLS_BackgroundCallBack, ByVal ByRFC As Boolean, ByVal CancelAcum As Boolean)
         Try
             Dim DTNext As New CLS_BackgroundResponseInfo
             DTNext.StepCustom = "OPENSPLASIMA"
@@ -522,7 +522,7 @@ Public Class CLS_ImportCatalogoNomina_BAL
 
     Sub TruncateBookAcum()
         Try
-            ImportNominaDal.TrucateBooksAcumuladosNOMINA()
+            ImportNominaDal.TruncateBooksAcumuladosNOMINA()
         Catch ex As Exception
             Throw New Exception(ex.Message)
         End Try

@@ -29,11 +29,11 @@ Namespace BusinessLayer
         ''' are not seen by this object.
         ''' </summary>
         Sub New()
-            Dim ConfigIvertBAL As New CLS_InvertConfig_BAL
-            ConfigInvertInfo = ConfigIvertBAL.GetConfig
+            Dim ConfigInvertBAL As New CLS_InvertConfig_BAL
+            ConfigInvertInfo = ConfigInvertBAL.GetConfig
         End Sub
         Public Sub TruncateBooks()
-            ImportNominaDal.TrucateBooks()
+            ImportNominaDal.TruncateBooks()
         End Sub
 
         Public Sub ValidaReciboUNICO()
@@ -48,7 +48,7 @@ Namespace BusinessLayer
                 Dim StrSxml As String
                 Dim dsxml As DataSet
                 Dim Recibo As CLS_ReciboBAL
-                Dim Importstdr As CLS_StructureBook_BAL
+                Dim ImportRecibos As CLS_StructureBook_BAL
                 Dim ImportComplementoN As CLS_StructureBook_BAL
                 Dim ImportDeducciones As CLS_StructureBook_BAL
                 Dim Percepciones As CLS_StructureBook_BAL
@@ -84,7 +84,7 @@ Namespace BusinessLayer
                 BooksName.Add(New CLS_StructureBook_BAL("dbLogsErrorNomina", 1))
                 BooksName.Add(New CLS_StructureBook_BAL("NominaXml", 1))
 
-                Importstdr = BooksName.Find(Function(item) item.BookName = "ReciboNomina")
+                ImportRecibos = BooksName.Find(Function(item) item.BookName = "ReciboNomina")
                 ImportComplementoN = BooksName.Find(Function(item) item.BookName = "ComplementoNomina")
                 ImportDeducciones = BooksName.Find(Function(item) item.BookName = "DeduccionesNomina")
                 Percepciones = BooksName.Find(Function(item) item.BookName = "PercepcionesNomina")
@@ -94,7 +94,6 @@ Namespace BusinessLayer
                 NominaXml = BooksName.Find(Function(item) item.BookName = "NominaXml")
 
                 CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "Init", .IntValue = dtFiles.Rows.Count, .MssgGral = "Procesando", .MssgDet = "Cargando..."})
-                Dim BanConcepto As Boolean = False
                 ' Empty input reports FIN straight away, without InsertBook or DropDuplicates.
                 If dtFiles.Rows.Count = 0 Then
                     CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FIN", .BoolValue = ConfigInvertInfo.ProcessAutomatic, .MssgGral = "Procesando", .MssgDet = "Cargando..."})
@@ -168,7 +167,7 @@ Namespace BusinessLayer
                                 ' staged, and the file stays in place.
                                 Continue For
                             End If
-                            newrow = Importstdr.Data.NewRow()
+                            newrow = ImportRecibos.Data.NewRow()
 
                             newrow("Version") = Cfd3_3.Version
                             newrow("Serie") = Cfd3_3.Serie
@@ -222,11 +221,11 @@ Namespace BusinessLayer
                             For Each itemNomina In ListNomina12
                                 Dim newRowComplemento = ImportComplementoN.Data.NewRow
 
-                                ' Complement rows take Importstdr.Fol_Act while the receipt row is
+                                ' Complement rows take ImportRecibos.Fol_Act while the receipt row is
                                 ' still not added. The receipt row is added only at 293, after all
                                 ' of its complements and their detail rows, so keep that order if
                                 ' the AddRow calls move.
-                                newRowComplemento("IdReciboNomina") = Importstdr.Fol_Act
+                                newRowComplemento("IdReciboNomina") = ImportRecibos.Fol_Act
                                 newRowComplemento("Version") = itemNomina.Version
                                 newRowComplemento("TipoNomina") = itemNomina.TipoNomina
                                 ' Dates are written as yyyy-MM-dd text, dropping any time part.
@@ -280,21 +279,21 @@ Namespace BusinessLayer
 
                                 'Deduccion
                                 If Not itemNomina.Deducciones Is Nothing Then
-                                    For Each itemDeduccione In itemNomina.Deducciones.Deducciones
-                                        Dim newRowDeduccion2 = ImportDeducciones.Data.NewRow
-                                        newRowDeduccion2("IdComplementoNomina") = ImportComplementoN.Fol_Act
+                                    For Each itemDeduccion In itemNomina.Deducciones.Deducciones
+                                        Dim newRowDeduccion = ImportDeducciones.Data.NewRow
+                                        newRowDeduccion("IdComplementoNomina") = ImportComplementoN.Fol_Act
                                         ' The deduction totals are copied onto every deduction
                                         ' row. Three deductions under a TotalImpuestosRetenidos of
                                         ' 500 give three rows each holding 500, so summing the
                                         ' column gives 1500. A complement with no deduction items
                                         ' writes no row, and its totals are not stored.
-                                        newRowDeduccion2("TotalImpuestosRetenidos") = itemNomina.Deducciones.TotalImpuestosRetenidos
-                                        newRowDeduccion2("TotalOtrasDeducciones") = itemNomina.Deducciones.TotalOtrasDeducciones
-                                        newRowDeduccion2("TipoDeduccion") = itemDeduccione.TipoDeduccion
-                                        newRowDeduccion2("Clave") = itemDeduccione.Clave
-                                        newRowDeduccion2("Concepto") = itemDeduccione.Concepto
-                                        newRowDeduccion2("Importe") = itemDeduccione.Importe
-                                        ImportDeducciones.AddRow(newRowDeduccion2)
+                                        newRowDeduccion("TotalImpuestosRetenidos") = itemNomina.Deducciones.TotalImpuestosRetenidos
+                                        newRowDeduccion("TotalOtrasDeducciones") = itemNomina.Deducciones.TotalOtrasDeducciones
+                                        newRowDeduccion("TipoDeduccion") = itemDeduccion.TipoDeduccion
+                                        newRowDeduccion("Clave") = itemDeduccion.Clave
+                                        newRowDeduccion("Concepto") = itemDeduccion.Concepto
+                                        newRowDeduccion("Importe") = itemDeduccion.Importe
+                                        ImportDeducciones.AddRow(newRowDeduccion)
                                     Next
                                 End If
                                 'Percepciones
@@ -347,7 +346,7 @@ Namespace BusinessLayer
                                 newrow("FechaCancelacion") = FechaCancelada.ToString("yyyy-MM-dd HH:mm")
                             End If
 
-                            Importstdr.AddRow(newrow)
+                            ImportRecibos.AddRow(newrow)
 
                             Dim newrowXml = NominaXml.Data.NewRow
 
@@ -378,7 +377,7 @@ Namespace BusinessLayer
                         ' at most one receipt, so the count always passes through 2000. Child and
                         ' log rows go out with the batch they were built in. For example, 4500
                         ' receipts flush 2000, then 2000, then 500 at the end.
-                        If Importstdr.Data.Rows.Count = 2000 Then
+                        If ImportRecibos.Data.Rows.Count = 2000 Then
                             ImportBal.InsertBook(BooksName)
                             BooksName.Clear()
                             BooksName.Add(New CLS_StructureBook_BAL("ReciboNomina", 1))
@@ -390,7 +389,7 @@ Namespace BusinessLayer
                             BooksName.Add(New CLS_StructureBook_BAL("dbLogsErrorNomina", 1))
                             BooksName.Add(New CLS_StructureBook_BAL("NominaXml", 1))
 
-                            Importstdr = BooksName.Find(Function(item) item.BookName = "ReciboNomina")
+                            ImportRecibos = BooksName.Find(Function(item) item.BookName = "ReciboNomina")
                             ImportComplementoN = BooksName.Find(Function(item) item.BookName = "ComplementoNomina")
                             ImportDeducciones = BooksName.Find(Function(item) item.BookName = "DeduccionesNomina")
                             Percepciones = BooksName.Find(Function(item) item.BookName = "PercepcionesNomina")
@@ -399,7 +398,7 @@ Namespace BusinessLayer
                             dbLogsErrorNomina = BooksName.Find(Function(item) item.BookName = "dbLogsErrorNomina")
                             NominaXml = BooksName.Find(Function(item) item.BookName = "NominaXml")
 
-                            Importstdr.Data.Clear()
+                            ImportRecibos.Data.Clear()
                             ImportComplementoN.Data.Clear()
                             ImportDeducciones.Data.Clear()
                             Percepciones.Data.Clear()
@@ -497,19 +496,19 @@ Namespace BusinessLayer
         ''' "1" means success, and any other text is shown as the error. TruncateBooks runs only on
         ''' success. Nothing is rethrown here, even in automatic mode.
         ''' </summary>
-        Public Sub ExectStoredMigration(ByVal CallBack As CLS_BackgroundCallBack)
+        Public Sub ExecStoredMigration(ByVal CallBack As CLS_BackgroundCallBack)
             Try
 
                 CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "ProcessM", .MssgGral = "Importando Recibos.", .MssgDet = "Este proceso puede demorar varios minutos ..."})
-                Dim M As DataTable = NASA.PROCNASA.DataAccess.SqlHelper.GetTableFromStoredProcedure("usp_RPT_IMPORTNOMINAMAX", Nothing, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, 9999)
+                Dim dtRes As DataTable = NASA.PROCNASA.DataAccess.SqlHelper.GetTableFromStoredProcedure("usp_RPT_IMPORTNOMINAMAX", Nothing, NASA.PROCNASA.GLOBAL.CONFIG.SystemConnectionString, 9999)
                 ' An empty result throws at Rows(0) and is reported as ERRORIMPORT.
-                Dim tmp As String = M.Rows(0)("Res")
+                Dim sRes As String = dtRes.Rows(0)("Res")
 
-                If tmp.Equals("1") Then
+                If sRes.Equals("1") Then
                     CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "FINISHED", .BoolValue = ConfigInvertInfo.ProcessAutomatic})
                     TruncateBooks()
                 Else
-                    CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "ERRORIMPORT", .MssgError = tmp, .MssgGral = "Procesando", .MssgDet = "Cargando..."})
+                    CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "ERRORIMPORT", .MssgError = sRes, .MssgGral = "Procesando", .MssgDet = "Cargando..."})
                 End If
 
             Catch ex As Exception
@@ -598,7 +597,6 @@ Namespace BusinessLayer
             ' Expects the paternal surname, then the maternal surname, then the given names: the
             ' first space becomes % and the second becomes $. "GONZALEZ CRUZ JUAN CARLOS" becomes
             ' "GONZALEZ%CRUZ$JUAN CARLOS", giving P "GONZALEZ", M "CRUZ" and N "JUAN CARLOS".
-            Dim Nombre As String, apePat As String, apeMat As String
             Dim Res As String
             Dim Lon As Integer
             Dim i As Integer

@@ -61,14 +61,14 @@ Partial Public Class CLS_PRILAZAVeltaRixBAL
 
     Public Sub ActualizaTablasCamposZalbeno()
         Try
-            Dim o As New CLS_PRILAZAZalbenoDAL
-            o.ActualizaTablasCamposZalbeno()
+            Dim oDAL As New CLS_PRILAZAZalbenoDAL
+            oDAL.ActualizaTablasCamposZalbeno()
 
         Catch ex As Exception
-            Dim s As String = String.Format("CLS_PRILAZAZalbenoBAL.ActualizaTablasCamposZalbeno: {0}", ex.Message)
+            Dim sMessage As String = String.Format("CLS_PRILAZAZalbenoBAL.ActualizaTablasCamposZalbeno: {0}", ex.Message)
             ' The message reaches the console even if a caller discards the exception.
-            Console.WriteLine(s)
-            Throw New Exception(s)
+            Console.WriteLine(sMessage)
+            Throw New Exception(sMessage)
 
         End Try
 

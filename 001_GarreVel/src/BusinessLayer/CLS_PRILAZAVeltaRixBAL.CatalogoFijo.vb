@@ -13,16 +13,16 @@ Namespace BusinessLayer
         Private Sub VerifyZalbeno_Fiscales_Ribbon()
             Dim row_names As Generic.List(Of String) = New Generic.List(Of String)
             Dim controller As CLS_RibbonConfiguration = New CLS_RibbonConfiguration
-            Dim table2 As DataTable = controller.GetSimpleTable()
+            Dim tableConfig As DataTable = controller.GetSimpleTable()
             Try
-                Dim rowCount As Integer
+                Dim interfacesSATId As Integer
                 Dim row As DataRow
                 Dim parentId As Integer
                 ' The whole group is built only when no row matches this filter. If one exists,
                 ' nothing is inserted.
-                Dim select2 As Array = table2.Select("Description = 'Fiscales' and ProgramCode = 'Zalbeno'")
+                Dim selectFiscales As Array = tableConfig.Select("Description = 'Fiscales' and ProgramCode = 'Zalbeno'")
 
-                If select2.Length <= 0 Then
+                If selectFiscales.Length <= 0 Then
                     Dim parent As New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
                     With parent
@@ -45,7 +45,7 @@ Namespace BusinessLayer
                         .ProgramCode = "Zalbeno"
                     End With
 
-                    rowCount = controller.InsertParent(parent)
+                    interfacesSATId = controller.InsertParent(parent)
 
                     row_names.Clear()
 
@@ -79,9 +79,9 @@ Namespace BusinessLayer
                             .ItemType = 2
                             .MenuOptionId = menu_option_id
                             .Order = 0
-                            ' rowCount is not a count. It holds the id that InsertParent returned
-                            ' for "Interfaces SAT", so all four options hang under that group.
-                            .ParentId = rowCount
+                            ' The id that InsertParent returned for "Interfaces SAT": all four
+                            ' options hang under that group.
+                            .ParentId = interfacesSATId
                             .ProgramCode = "Zalbeno"
                         End With
 
@@ -105,9 +105,8 @@ Namespace BusinessLayer
                 Dim BookNumber As String = CStr(IIf(Mid(BookName, 1, 5) = "dbENC", Mid(BookName, 6, 4), "0"))
 
 
-                Dim SearchSql As String = BookName
 
-                Dim sqlSearch_ As String = String.Format("select * from {0}", QuoteTableName(SearchSql))
+                Dim sqlSearch_ As String = String.Format("select * from {0}", QuoteTableName(BookName))
 
                 ' With "NO", the load runs only when the table is empty or could not be read.
                 ' Existing rows keep it at "NO" and leave the table untouched.
@@ -120,16 +119,16 @@ Namespace BusinessLayer
 
                     ' The truncate runs on the system connection string, separately from any PRILAZA
                     ' transaction used below.
-                    TruncateLista(SearchSql)
+                    TruncateLista(BookName)
 
                     If SqlHelper.PRILAZAConnections IsNot Nothing Then
                         ' When shared PRILAZA connections exist, the command reuses their connection
                         ' and transaction so it sees the same transactional state.
-                        Dim PRILAZAConnecton As Tuple(Of SqlConnection, SqlTransaction) = SqlHelper.GetPRILAZAConnections(CONFIG.SystemConnectionString)
+                        Dim PRILAZAConnection As Tuple(Of SqlConnection, SqlTransaction) = SqlHelper.GetPRILAZAConnections(CONFIG.SystemConnectionString)
 
-                        If PRILAZAConnecton IsNot Nothing Then
-                            cn = PRILAZAConnecton.Item1
-                            cmd = New SqlCommand(sqlSearch_, PRILAZAConnecton.Item1, PRILAZAConnecton.Item2)
+                        If PRILAZAConnection IsNot Nothing Then
+                            cn = PRILAZAConnection.Item1
+                            cmd = New SqlCommand(sqlSearch_, PRILAZAConnection.Item1, PRILAZAConnection.Item2)
                         End If
                     Else
                         cn = New SqlConnection(CONFIG.SystemConnectionString)
@@ -185,21 +184,20 @@ Namespace BusinessLayer
 
         Public Sub BulkIns(BookName As String, dt As DataTable)
             Try
-                Dim destinationTableName As String = BookName
 
                 ' When the eBook connection is set, the bulk copy runs inside its transaction.
                 ' Otherwise it opens its own connection.
                 If SqlHelper.PRILAZAConnections IsNot Nothing AndAlso SqlHelper.PRILAZAConnections.ConnectionEbook IsNot Nothing Then
 
                     Using bulkCopy As SqlBulkCopy = New SqlBulkCopy(SqlHelper.PRILAZAConnections.ConnectionEbook, SqlBulkCopyOptions.Default, SqlHelper.PRILAZAConnections.TransactionEbook)
-                        bulkCopy.DestinationTableName = destinationTableName
+                        bulkCopy.DestinationTableName = BookName
                         bulkCopy.WriteToServer(dt)
                         bulkCopy.Close()
                     End Using
 
                 Else
                     Using bulkCopy As SqlBulkCopy = New SqlBulkCopy(CONFIG.SystemConnectionString)
-                        bulkCopy.DestinationTableName = destinationTableName
+                        bulkCopy.DestinationTableName = BookName
                         bulkCopy.WriteToServer(dt)
                         bulkCopy.Close()
                     End Using
@@ -213,8 +211,7 @@ Namespace BusinessLayer
 
         Public Sub TruncateLista(BookName As String)
             Try
-                Dim destinationTableName As String = BookName
-                Dim strQuery As String = String.Format("Truncate table {0};", QuoteTableName(destinationTableName))
+                Dim strQuery As String = String.Format("Truncate table {0};", QuoteTableName(BookName))
 
                 SqlHelper.ExecuteNonQuery(strQuery, CONFIG.SystemConnectionString)
             Catch ex As Exception

@@ -42,7 +42,6 @@ Namespace BusinessLayer
                 bRegimenDeduPerc.UpDateCatConceptVisorSAt()
 
                 '********** PROCREA ******************
-                Dim oMyCat As New Hashtable
 
                 DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(New Windows.Forms.Form, GetType(NASA.CONSOFT.CoreFoundation.WaitForm1), True, True, False)
                 DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("VeltaRix Tablas Fijas con Registros.")
@@ -100,8 +99,8 @@ Namespace BusinessLayer
                 SaveCatalogoFijo("dbTITULOSRE", "NO")
 
                 ScriptId = "dtENTIDADES"
-                Dim oGuiasVigencia_BAL As New CLS_dtENTIDADESBAL
-                oGuiasVigencia_BAL.CreaEstructura()
+                Dim oENTIDADES_BAL As New CLS_dtENTIDADESBAL
+                oENTIDADES_BAL.CreaEstructura()
                 SaveCatalogoFijo("dtENTIDADES", "NO")
 
                 ScriptId = "dbCON_CONFIG"
@@ -491,11 +490,11 @@ Namespace BusinessLayer
         ''' </summary>
         Private Sub VerifyZalbeno_RecursosHumanos_Ribbon()
             Dim oListMenuChildItem As New List(Of String)
-            Dim oPapaOur As Integer
+            Dim oGrupo As Integer
 
             Dim Myribboninfo As NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo 'Entidades
             Dim Myribbonbal As New NASA.CONSOFT.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration  'Bussines
-            Dim oDataTableOur As DataTable
+            Dim oOptionMenu As DataTable
 
             ' This read is outside the Try, so its exceptions reach the caller instead of the
             ' message box.
@@ -527,14 +526,14 @@ Namespace BusinessLayer
                         .ProgramCode = "VELTARIX"
                     End With
                     ' The returned id becomes the ParentId of this group's options.
-                    oPapaOur = Myribbonbal.InsertParent(Myribboninfo)
+                    oGrupo = Myribbonbal.InsertParent(Myribboninfo)
 
 
                     oListMenuChildItem.Clear()
                     oListMenuChildItem.Add("ABC de Trabajadores")
                     oListMenuChildItem.Add("Relación Empleados")
 
-                    oDataTableOur = Myribbonbal.GetOptionMenu()
+                    oOptionMenu = Myribbonbal.GetOptionMenu()
                     ' Each option text must exist in the Opcion column of the option menu table. A
                     ' missing one leaves Select empty, and GetValue(0) throws. The section then
                     ' ends at the message box, and the rows inserted before it stay.
@@ -543,7 +542,7 @@ Namespace BusinessLayer
 
                         ' The option text goes inside single quotes in the filter, so it must not
                         ' contain a single quote.
-                        Dim oRow As DataRow = oDataTableOur.Select(String.Format("Opcion = '{0}'", itmChild)).GetValue(0)
+                        Dim oRow As DataRow = oOptionMenu.Select(String.Format("Opcion = '{0}'", itmChild)).GetValue(0)
                         ' Read by position: column 0 is taken as the option id and column 1 as the
                         ' text shown in the ribbon. A change in the column order of GetOptionMenu
                         ' changes both.
@@ -555,7 +554,7 @@ Namespace BusinessLayer
                             .ItemType = 2
                             .MenuOptionId = oOption
                             .Order = 0
-                            .ParentId = oPapaOur
+                            .ParentId = oGrupo
                             .ProgramCode = "VELTARIX"
                         End With
                         Myribbonbal.InsertChild(Myribboninfo)
@@ -571,7 +570,7 @@ Namespace BusinessLayer
                     End With
                     ' The option list is cleared and the table is read again before the second
                     ' group.
-                    oPapaOur = Myribbonbal.InsertParent(Myribboninfo)
+                    oGrupo = Myribbonbal.InsertParent(Myribboninfo)
 
 
                     oListMenuChildItem.Clear()
@@ -580,11 +579,11 @@ Namespace BusinessLayer
                     oListMenuChildItem.Add("Contratos")
                     oListMenuChildItem.Add("Contratos Masivos")
 
-                    oDataTableOur = Myribbonbal.GetOptionMenu()
+                    oOptionMenu = Myribbonbal.GetOptionMenu()
                     For Each itmChild In oListMenuChildItem
                         Myribboninfo = New NASA.CONSOFT.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
-                        Dim oRow As DataRow = oDataTableOur.Select(String.Format("Opcion = '{0}'", itmChild)).GetValue(0)
+                        Dim oRow As DataRow = oOptionMenu.Select(String.Format("Opcion = '{0}'", itmChild)).GetValue(0)
                         Dim oOption As Integer = oRow.Item(0)
                         Dim oRepString As String = oRow.Item(1)
 
@@ -593,7 +592,7 @@ Namespace BusinessLayer
                             .ItemType = 2
                             .MenuOptionId = oOption
                             .Order = 0
-                            .ParentId = oPapaOur
+                            .ParentId = oGrupo
                             .ProgramCode = "VELTARIX"
                         End With
                         Myribbonbal.InsertChild(Myribboninfo)

@@ -209,7 +209,6 @@ Namespace BusinessLayer
 
 
 
-                Dim DBNomina As String = CONFIG.SystemConnectionString
 
                 Dim objCLS_TipoCalculoBAL As CLS_TipoCalculoBAL = New CLS_TipoCalculoBAL
                 ' La estructura de la tabla siempre va en primer lugar.
@@ -416,14 +415,14 @@ Namespace BusinessLayer
                 Dim objCLS_ExtraBook_DAL As Global.GarreVel.DataLayer.CLS_ExtraBook_DAL = New Global.GarreVel.DataLayer.CLS_ExtraBook_DAL
 
                 ' Categorias de nominas
-                Dim objCLS_ConceptoGrupo_BAL As CLS_dbCATEGORIASNOMINABAL = New CLS_dbCATEGORIASNOMINABAL
+                Dim objCLS_dbCATEGORIASNOMINABAL As CLS_dbCATEGORIASNOMINABAL = New CLS_dbCATEGORIASNOMINABAL
 
                 '---Validar que el libro exista
                 objCLS_ExtraBook_DAL.ValideExistBook("dbCATEGORIASNOMINA")
                 ' This is the only entry built from m_Assembly; every other call passes the
                 ' literal "VeltaRix". The two are equal now, but changing m_Assembly alone
                 ' would change only this entry.
-                template.Add(objCLS_ConceptoGrupo_BAL.GetBookStructure(m_Assembly))
+                template.Add(objCLS_dbCATEGORIASNOMINABAL.GetBookStructure(m_Assembly))
 
                 Dim objCLS_Acum_M_Zalbeno_BAL As CLS_Acum_M_Zalbeno_BAL = New CLS_Acum_M_Zalbeno_BAL
                 template.Add(objCLS_Acum_M_Zalbeno_BAL.GetBookStructure("VeltaRix"))

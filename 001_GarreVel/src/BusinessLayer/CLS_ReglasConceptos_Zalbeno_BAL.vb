@@ -370,7 +370,7 @@ Namespace BusinessLayer
 
                         End If
                     Next
-                    dal_book.TrucateBook()
+                    dal_book.TruncateBook()
                 End If
 
 

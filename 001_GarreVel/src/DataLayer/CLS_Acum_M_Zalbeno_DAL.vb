@@ -200,7 +200,7 @@ Namespace DataLayer
             End Try
         End Function
 
-        Sub TrucateBookTmpAcum()
+        Sub TruncateBookTmpAcum()
             Try
                 Dim objCLS_BOOK_DAL As New CLS_MAESTRA()
                 objCLS_BOOK_DAL.ConnectionString = CONFIG.SystemConnectionString

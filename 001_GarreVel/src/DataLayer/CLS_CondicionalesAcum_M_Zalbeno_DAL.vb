@@ -97,7 +97,7 @@ Public Class CLS_CondicionalesAcum_M_Zalbeno_DAL
             Throw New Exception(message)
         End Try
     End Function
-    Sub TrucateBook()
+    Sub TruncateBook()
         Try
             'borrar book
             Dim cls_M As NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA = New NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA()
@@ -113,7 +113,7 @@ Public Class CLS_CondicionalesAcum_M_Zalbeno_DAL
             SqlHelper.ExecuteNonQuery(selectstring, [GLOBAL].CONFIG.SystemConnectionString)
 
         Catch ex As Exception
-            Throw New Exception(String.Format("CLS_CondicionalesAcum_M_Zalbeno_DAL:TrucateBook:{0}", ex.Message))
+            Throw New Exception(String.Format("CLS_CondicionalesAcum_M_Zalbeno_DAL:TruncateBook:{0}", ex.Message))
 
         End Try
 

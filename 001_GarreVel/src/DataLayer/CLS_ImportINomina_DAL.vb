@@ -36,12 +36,12 @@ Namespace DataLayer
 
 #Region "Staging and cleaning"
 
-        Public Sub TrucateBooks()
-            VaciaTablas("TrucateBooks", TablasRecibos)
+        Public Sub TruncateBooks()
+            VaciaTablas("TruncateBooks", TablasRecibos)
         End Sub
 
-        Public Sub TrucateBooksAcumuladosNOMINA()
-            VaciaTablas("TrucateBooksAcumuladosNOMINA", CLS_TrabAcumuladosNomina_BAL.HeaderTableName)
+        Public Sub TruncateBooksAcumuladosNOMINA()
+            VaciaTablas("TruncateBooksAcumuladosNOMINA", CLS_TrabAcumuladosNomina_BAL.HeaderTableName)
         End Sub
 
         ''' <summary>Empties the imported receipts.</summary>

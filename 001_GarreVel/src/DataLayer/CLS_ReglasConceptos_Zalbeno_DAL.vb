@@ -67,12 +67,12 @@ Namespace DataLayer
         End Function
 
         ''' <summary>Empties both tables of the book and starts its numbering again at 1.</summary>
-        Public Sub TrucateBook()
+        Public Sub TruncateBook()
             Try
                 Dim sql As String = String.Format("TRUNCATE TABLE {0}; TRUNCATE TABLE {1}; UPDATE DBCONF_BLOQ SET FOL_ACT = 1 WHERE DES_BLOQ = @Libro", HeaderTableName, DetailTableName)
                 SqlHelper.ExecuteNonQuery(sql, New Hashtable From {{"@Libro", BookName}}, m_ConnectionString)
             Catch ex As Exception
-                Throw New Exception(String.Format("CLS_ReglasConceptos_Zalbeno_DAL.TrucateBook: {0}", ex.Message))
+                Throw New Exception(String.Format("CLS_ReglasConceptos_Zalbeno_DAL.TruncateBook: {0}", ex.Message))
             End Try
         End Sub
 

@@ -80,7 +80,7 @@ Public Class ReglasConceptosTests
 
     <Fact>
     Public Sub UpdateCondicinalZalbeno_ReloadsTheBookWithTheConceptsTheRulesMap()
-        Call New CLS_CondicionalesAcum_M_Zalbeno_BAL().UpdateCondicinalZalbeno()
+        Call New CLS_CondicionalesAcum_M_Zalbeno_BAL().UpdateCondicionalZalbeno()
 
         Assert.StartsWith("TRUNCATE TABLE dbCondicionalAcum ", SqlHelper.Calls(0).Text)
         Dim altas = SqlHelper.Calls.Skip(1).ToList()

@@ -36,7 +36,7 @@ Namespace BusinessLayer
         ''' Reloads the book with the concepts that the concept rules map: the keys of the header
         ''' rows (those with no PADRE) of the rules sheet, once each, in sheet order.
         ''' </summary>
-        Public Sub UpdateCondicinalZalbeno()
+        Public Sub UpdateCondicionalZalbeno()
             Try
                 Dim Hoja As DataTable = New CLS_ReglasConceptos_Zalbeno_BAL().GetData().Tables(0)
                 Dim Claves As List(Of String) = Hoja.Rows.Cast(Of DataRow)().

@@ -33,7 +33,7 @@ Namespace BusinessLayer
                        CLS_RegimenDeduPerc_INFO.FieldNames.Header.Descripcion & ",Descripción,Texto,500,2,E")
         End Sub
 
-        Public Sub UpDateCatConceptVisorSAt()
+        Public Sub UpdateCatConceptVisorSAT()
             RecargaLibro(My.Resources.RegimenDeduPerc_REG)
         End Sub
     End Class
@@ -45,7 +45,7 @@ Namespace BusinessLayer
             MyBase.New(BookName, "dbReglasConceptosVisor", "dbReglasConceptosVisorDet")
         End Sub
 
-        Public Sub UpDateCatConceptVisorSAt()
+        Public Sub UpdateCatConceptVisorSAT()
             RecargaLibro(My.Resources.ReglasConceptosVisor_REG)
         End Sub
     End Class
@@ -61,7 +61,7 @@ Namespace BusinessLayer
             MyBase.New(BookName, BookName, "dbCATEGORIASNOMINADET")
         End Sub
 
-        Public Sub UpDateConceptosSAT()
+        Public Sub UpdateConceptosSAT()
             RecargaLibro(My.Resources.dbCATEGORIASNOMINA_REG)
         End Sub
     End Class

@@ -212,9 +212,9 @@ Namespace BusinessLayer
             'submenu finiquitos
             Dim MenuItemFiniquitos As Integer = objMenuBusinessLayer.CreateMenuItem(ItemCveModulo, "Finiquitos", "Finiquitos", "VeltaRix")
             'submenu catalogo finiquitos
-            Dim MenuItemCatFiiquitos As Integer = objMenuBusinessLayer.CreateMenuItem(MenuItemFiniquitos, "Catalogo Finiquitos", "Catalogo Finiquitos", "VeltaRix")
-            objMenuBusinessLayer.CreateMenuOption(MenuItemCatFiiquitos, "Tipos de Finiquito", "Tipos de Finiquito", "EXE", $"{m_InvertEXE}", "&USR &PASS 00 ", CLS_Image.ConvertImageToByteArray(My.Resources.Tipos_Finiquitos, ImageFormat.Png), "", "VeltaRix")
-            objMenuBusinessLayer.CreateMenuOption(MenuItemCatFiiquitos, "Causas Separacion", "Causas Separacion", "EXE", $"{m_InvertEXE}", "&USR &PASS 01 ", CLS_Image.ConvertImageToByteArray(My.Resources.Causas_Finiquitos, ImageFormat.Png), "", "VeltaRix")
+            Dim MenuItemCatFiniquitos As Integer = objMenuBusinessLayer.CreateMenuItem(MenuItemFiniquitos, "Catalogo Finiquitos", "Catalogo Finiquitos", "VeltaRix")
+            objMenuBusinessLayer.CreateMenuOption(MenuItemCatFiniquitos, "Tipos de Finiquito", "Tipos de Finiquito", "EXE", $"{m_InvertEXE}", "&USR &PASS 00 ", CLS_Image.ConvertImageToByteArray(My.Resources.Tipos_Finiquitos, ImageFormat.Png), "", "VeltaRix")
+            objMenuBusinessLayer.CreateMenuOption(MenuItemCatFiniquitos, "Causas Separacion", "Causas Separacion", "EXE", $"{m_InvertEXE}", "&USR &PASS 01 ", CLS_Image.ConvertImageToByteArray(My.Resources.Causas_Finiquitos, ImageFormat.Png), "", "VeltaRix")
             'submenu procesos finiquitos
             Dim MenuItemProcFINiquitos As Integer = objMenuBusinessLayer.CreateMenuItem(MenuItemFiniquitos, "Procesos Finiquitos", "Procesos Finiquitos", "VeltaRix")
             objMenuBusinessLayer.CreateMenuOption(MenuItemProcFINiquitos, "Cálculo de Finiquito", "Cálculo de Finiquito", "EXE", $"{m_InvertEXE}", "&USR &PASS 02", CLS_Image.ConvertImageToByteArray(My.Resources.Calculo_Finiquito, ImageFormat.Png), "", "VeltaRix")

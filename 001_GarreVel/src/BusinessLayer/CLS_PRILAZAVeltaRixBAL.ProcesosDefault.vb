@@ -27,19 +27,19 @@ Namespace BusinessLayer
                 Dim bCondicionalZalbeno_BAL As New CLS_CondicionalesAcum_M_Zalbeno_BAL
                 ' These updates run before the wait form is shown, so no progress text is visible
                 ' while they work.
-                bCondicionalZalbeno_BAL.UpdateCondicinalZalbeno()
+                bCondicionalZalbeno_BAL.UpdateCondicionalZalbeno()
 
                 Dim bReglasConceptosZalbeno_BAL As New CLS_ReglasConceptos_Zalbeno_BAL
                 bReglasConceptosZalbeno_BAL.UpdateReglasConceptosZalbeno()
 
                 Dim bReglasConceptosVisor_BAL As New ReglasConceptosVisor_BAL
-                bReglasConceptosVisor_BAL.UpDateCatConceptVisorSAt()
+                bReglasConceptosVisor_BAL.UpdateCatConceptVisorSAT()
 
                 Dim bCategoriasNomina_BAL As New CLS_dbCATEGORIASNOMINABAL
-                bCategoriasNomina_BAL.UpDateConceptosSAT()
+                bCategoriasNomina_BAL.UpdateConceptosSAT()
 
                 Dim bRegimenDeduPerc As New CLS_RegimenDeduPerc_BAL
-                bRegimenDeduPerc.UpDateCatConceptVisorSAt()
+                bRegimenDeduPerc.UpdateCatConceptVisorSAT()
 
                 '********** PROCREA ******************
 

@@ -227,21 +227,21 @@ Namespace BusinessLayer
 
 
             Dim clienteWeb As New System.Net.WebClient
-            Dim sw_h As Boolean = False
+            Dim descargado As Boolean = False
             Try
                 ' Any download failure, including a bad path, is swallowed, and the embedded copy
                 ' of the sheet is written instead.
                 clienteWeb.DownloadFile(New Uri(shared_file), source)
-                sw_h = True
+                descargado = True
             Catch ex As Exception
 
             End Try
             clienteWeb.Dispose()
 
-            If sw_h = False Then
+            If descargado = False Then
                 CLS_FileAccess.WriteFile(source, My.Resources.ReglasConceptosZalbeno)
             End If
-            Dim lstSesion As DataSet = CLS_Excel.GetExcelData(source)
+            Dim dsReglas As DataSet = CLS_Excel.GetExcelData(source)
 
             If (IO.File.Exists(source)) Then
                 ' The copy is deleted only after a successful read. If GetExcelData throws, the
@@ -249,7 +249,7 @@ Namespace BusinessLayer
                 IO.File.Delete(source)
             End If
 
-            Return lstSesion
+            Return dsReglas
         End Function
 
 
@@ -261,7 +261,7 @@ Namespace BusinessLayer
 
             Try
 
-                Dim dat As New CLS_StructureBook_DAL
+                Dim oStructureDAL As New CLS_StructureBook_DAL
                 Dim dal_book As New CLS_ReglasConceptos_Zalbeno_DAL
                 Dim mdal As New CLS_MAESTRA
                 Dim cve_bloq As Integer
@@ -281,9 +281,9 @@ Namespace BusinessLayer
                 ' Only the first sheet is read. A DataSet with no tables throws here.
                 dt_gen = Data.Tables(0)
                 '''''''Para el destino'''''
-                dt_bal = dat.GetStructure(BookName, 1)
+                dt_bal = oStructureDAL.GetStructure(BookName, 1)
                 ''''' Para el Origen ''' 
-                dt_str = dat.GetStructure(BookName, 2)
+                dt_str = oStructureDAL.GetStructure(BookName, 2)
 
                 'Valida que la hoja tenga registros
                 If (Not dt_gen Is Nothing AndAlso dt_gen.Rows.Count > 0) Then
@@ -387,9 +387,9 @@ Namespace BusinessLayer
                     Else
                         data_to_save = dt_bal
                     End If
-                    dat.BulkIns(nom_table, data_to_save)
+                    oStructureDAL.BulkIns(nom_table, data_to_save)
                     ' UpdateFolAct receives the number of rows just inserted for that table.
-                    dat.UpdateFolAct(nom_table, data_to_save.Rows.Count)
+                    oStructureDAL.UpdateFolAct(nom_table, data_to_save.Rows.Count)
 
                 Next
                 Return 1

@@ -24,11 +24,11 @@ Public Class CLS_CondicionalesAcum_M_Zalbeno_DAL
 
             ' The physical table is looked up from the book name rather than taken from
             ' HeaderTableName.
-            Dim htbl_Name = NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer.Functions.GetHeaderTableName(BookName,
+            Dim HeaderName = NASA.CONSOFT.CoreFoundation.eBOOK.DataLayer.Functions.GetHeaderTableName(BookName,
                                                                                                 [GLOBAL].CONFIG.SystemConnectionString)
             ' Id is an Integer, so only digits can reach the SQL text. Only the first returned row
             ' is used.
-            Dim selectstringH As String = String.Format("Select * from {0} where num_doc = {1}", htbl_Name, Id)
+            Dim selectstringH As String = String.Format("Select * from {0} where num_doc = {1}", HeaderName, Id)
             'Cargo la cabecera
             Dim dt_Header As DataTable = SqlHelper.ExecuteDatatable(selectstringH, [GLOBAL].CONFIG.SystemConnectionString)
             Dim entityHeader As CLS_CondicionalesAcum_M_Zalbeno_INFO = New CLS_CondicionalesAcum_M_Zalbeno_INFO

@@ -58,7 +58,7 @@ Public Class CLS_ExtraBook_DAL
             Throw New Exception($"ChangeNameTable:{ex.Message}")
         End Try
     End Sub
-    Public Sub CopyEstructureData(TableName As String, FieldIdentiy As String)
+    Public Sub CopyEstructureData(TableName As String, FieldIdentity As String)
         Try
             If ExistTable(String.Format("{0}_TMP", TableName)) Then
                 Dim SqlStr As String = String.Format("SELECT * FROM {0}_TMP", TableName)
@@ -77,7 +77,7 @@ Public Class CLS_ExtraBook_DAL
                 'GET COLUMNS
                 SqlStr = String.Empty
                 SqlStr += String.Format("INSERT INTO {0}(CVE_BLOQ, FHA_ALTA, USUARIO,NUM_DOC,{1})", TableHeaderName, ColumnNames)
-                SqlStr += String.Format("SELECT {0},GETDATE(),'{1}', {3},{4} FROM {2}_TMP", IdBook, Replace(gUsuario.Login, "'", "''"), TableName, FieldIdentiy, ColumnNames)
+                SqlStr += String.Format("SELECT {0},GETDATE(),'{1}', {3},{4} FROM {2}_TMP", IdBook, Replace(gUsuario.Login, "'", "''"), TableName, FieldIdentity, ColumnNames)
                 Dim res = SqlHelper.ExecuteNonQuery(SqlStr.ToString, CONFIG.SystemConnectionString)
 
                 If res > 0 Then
@@ -108,7 +108,7 @@ Public Class CLS_ExtraBook_DAL
             Throw New Exception($"AddColumnImage:{ex.Message}")
         End Try
     End Sub
-    Public Sub UpdateSingColumn(ListImages As Dictionary(Of String, Byte()), BookName As String, KeyParam As Dictionary(Of String, String))
+    Public Sub UpdateSingleColumn(ListImages As Dictionary(Of String, Byte()), BookName As String, KeyParam As Dictionary(Of String, String))
         Dim oSql As SqlClient.SqlConnection = Nothing
         Dim oCmd As SqlClient.SqlCommand = Nothing
         Try

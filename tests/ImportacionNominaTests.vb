@@ -82,7 +82,7 @@ Public Class ImportacionNominaTests
         File.WriteAllText(Path.Combine(m_Entrada, "v32.xml"), Recibo("UUID-V", "5").Replace("Version=""3.3""", "Version=""3.2"""))
         Configura(m_Entrada)
 
-        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ImportXMl(cb))
+        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomina_BAL().ImportXMl(cb))
 
         Assert.Equal({"LoadXMLBASE", "LoadXMLBASEHIDE", "Init", "Process", "Process", "Process", "Process", "Process", "FIN"}, eventos.Select(Function(e) e.StepCustom))
         Assert.Equal(5, eventos.Single(Function(e) e.StepCustom = "Init").IntValue)
@@ -116,7 +116,7 @@ Public Class ImportacionNominaTests
     Public Sub ImportXMl_WithoutTheInputFolderReportsError()
         Configura(Path.Combine(m_Entrada, "no"))
 
-        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ImportXMl(cb))
+        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomina_BAL().ImportXMl(cb))
 
         Assert.Equal("ERROR", eventos.Last().StepCustom)
         Assert.False(String.IsNullOrEmpty(eventos.Last().MssgError))
@@ -125,7 +125,7 @@ Public Class ImportacionNominaTests
 
     <Fact>
     Public Sub SeparaNombre_TakesPaternalThenMaternalSurnameThenTheGivenNames()
-        Dim bal As New CLS_ImportNomiva_BAL()
+        Dim bal As New CLS_ImportNomina_BAL()
         Assert.Equal({"GONZALEZ", "CRUZ", "JUAN CARLOS"}, {"P", "M", "N"}.Select(Function(p) bal.SeparaNombre("GONZALEZ CRUZ JUAN CARLOS", p)))
         Assert.Equal({"GONZALEZ", "JUAN", "X"}, {"P", "M", "N"}.Select(Function(p) bal.SeparaNombre("GONZALEZ JUAN", p)))
         Assert.Equal({"", "PEREZ", "X"}, {"P", "M", "N"}.Select(Function(p) bal.SeparaNombre("PEREZ", p)))
@@ -183,12 +183,12 @@ Public Class ImportacionNominaTests
     Public Sub ExecStoredMigration_Xml_FinishesWhenTheProcedureAnswersOne()
         Configura(m_Entrada)
         SqlHelper.Answers("usp_RPT_IMPORTNOMINAMAX") = Respuesta("1")
-        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ExecStoredMigration(cb))
+        Dim eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomina_BAL().ExecStoredMigration(cb))
         Assert.Equal("FINISHED", eventos.Last().StepCustom)
         Assert.Contains(SqlHelper.Calls, Function(c) c.Kind = "NonQuery" AndAlso c.Text.StartsWith("TRUNCATE TABLE [dbReciboNomina];"))
 
         SqlHelper.Answers("usp_RPT_IMPORTNOMINAMAX") = Respuesta("Conversion failed")
-        eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomiva_BAL().ExecStoredMigration(cb))
+        eventos = ImportacionNominaTests.Eventos(Sub(cb) Call New CLS_ImportNomina_BAL().ExecStoredMigration(cb))
         Assert.Equal("ERRORIMPORT", eventos.Last().StepCustom)
         Assert.Equal("Conversion failed", eventos.Last().MssgError)
     End Sub
@@ -213,7 +213,7 @@ Public Class ImportacionNominaTests
 
     <Fact>
     Public Sub StoredMigrations_CreateEachProcedureFromItsScriptInSeparateBatches()
-        Dim bal As New CLS_ImportNomiva_BAL()
+        Dim bal As New CLS_ImportNomina_BAL()
         bal.StoredMigration()
         bal.StoredMigrationAcumuladosNomina()
         bal.StoreSustituir()

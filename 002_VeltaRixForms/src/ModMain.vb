@@ -34,7 +34,7 @@ Public Module ModMain
     Public Function EjecutaProceso(ByVal Codigo As String) As Boolean
         Select Case Codigo.Trim.ToUpper
             Case "AAC"
-                Dim ImportNomina As New GarreVel.BusinessLayer.CLS_ImportNomiva_BAL
+                Dim ImportNomina As New GarreVel.BusinessLayer.CLS_ImportNomina_BAL
                 ImportNomina.LimpiaTablas()
                 Return True
             Case "PRILAZA_INVERT"

@@ -37,7 +37,7 @@ Public Class xINC300010
     Private EstatusBitacora As String = String.Empty
     Private BitacoraINFO As CLS_BitacoraImportacion_INFO
     Private BitacoraBAL As CLS_BitacoraImportacion_BAL
-    Private ImportNominaBAL As CLS_ImportNomiva_BAL
+    Private ImportNominaBAL As CLS_ImportNomina_BAL
 #End Region
 
 #Region "Funciones Publicas"
@@ -113,7 +113,7 @@ Public Class xINC300010
     ''' <param name="ImportBLL"></param>
     ''' <param name="TypeSummary"></param>
     ''' <remarks></remarks>
-    Private Sub TotalImport(ImportBLL As CLS_ImportNomiva_BAL, TypeSummary As String)
+    Private Sub TotalImport(ImportBLL As CLS_ImportNomina_BAL, TypeSummary As String)
         Dim Details As Boolean = False
         ' Any TypeSummary other than exactly "Resumen" requests details.
         If Not TypeSummary.Equals("Resumen") Then
@@ -247,7 +247,7 @@ Public Class xINC300010
         Try
             VerifyBitacora()
             If Not CallBack.CancellationPending Then
-                Dim ImportNominaBLL As New CLS_ImportNomiva_BAL
+                Dim ImportNominaBLL As New CLS_ImportNomina_BAL
                 Dim ConfigInvert As New CLS_InvertConfig_BAL
                 Dim infoConfigInvert As CLS_InvertConfig_INFO = ConfigInvert.GetConfig
                 ' Reset before every run, because CanceThread decides from these whether to write
@@ -492,7 +492,7 @@ Public Class xINC300010
                 gMaestraBAL = New CLS_gMaestra_BAL
                 ConfigInvertBAL = New CLS_InvertConfig_BAL
                 BitacoraBAL = New CLS_BitacoraImportacion_BAL
-                ImportNominaBAL = New CLS_ImportNomiva_BAL
+                ImportNominaBAL = New CLS_ImportNomina_BAL
                 BitacoraINFO = New CLS_BitacoraImportacion_INFO
                 ConfigInvertINFO = ConfigInvertBAL.GetConfig
                 ' Without a configuration, or without automatic processing enabled, the message is

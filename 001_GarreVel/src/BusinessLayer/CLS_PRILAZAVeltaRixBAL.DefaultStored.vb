@@ -10,7 +10,7 @@ Namespace BusinessLayer
         ''' </summary>
         Private Sub DefaultStored()
             Try
-                Dim oImportNomina As New CLS_ImportNomiva_BAL
+                Dim oImportNomina As New CLS_ImportNomina_BAL
 
                 oImportNomina.StoredMigration()
                 oImportNomina.StoredMigrationAcumuladosNomina()

@@ -31,7 +31,7 @@ Namespace BusinessLayer
                 Dim Recibos As DataTable = SqlHelper.ExecuteDatatable("SELECT R.UUID AS Name, R.XML, '' AS FullName, R.CANCELADO, R.FECHACANCELADO FROM gRecibos R " &
                                                                       "WHERE R.SATELITE = @Origen AND R.IdProyecto = @IdProyecto AND YEAR(R.FechaPago) = @Anio AND MONTH(R.FechaPago) = @Mes " &
                                                                       "AND (@Cancelados = 1 OR ISNULL(R.CANCELADO, 0) = 0)", args, CONFIG.SystemConnectionString)
-                Call New CLS_ImportNomiva_BAL().GetRecibos(CallBack, Recibos)
+                Call New CLS_ImportNomina_BAL().GetRecibos(CallBack, Recibos)
             Catch ex As Exception
                 CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgError = String.Format("CLS_gMaestra_BAL.InitGetReceipt: {0}", ex.Message)})
             End Try

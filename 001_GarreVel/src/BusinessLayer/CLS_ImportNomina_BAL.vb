@@ -18,7 +18,7 @@ Namespace BusinessLayer
     ''' Stages payroll receipts in batches and drives the migration procedures. Every method works
     ''' through one DAL instance and the configuration read in the constructor.
     ''' </summary>
-    Public Class CLS_ImportNomiva_BAL
+    Public Class CLS_ImportNomina_BAL
 
         Dim ImportNominaDal As New CLS_ImportINomina_DAL
 

@@ -101,7 +101,7 @@ Public Class ReportesNominaTests
                                Pantalla.Espera(Function() forma.TextEditNumTrab.Text = "3")
                                Assert.Equal(1500.5D, CDec(forma.TextEditTotal.Text))
                                Assert.Equal(1500.5D, CDec(forma.TextEditTotal1.Text))
-                               Assert.Equal(200.25D, CDec(forma.TextEditIRS.Text))
+                               Assert.Equal(200.25D, CDec(forma.TextEditISR.Text))
                            End Sub)
         Dim cifras = Consulta("CROSS JOIN")
         Assert.Equal(RFC, cifras.Parameters("@RFC"))

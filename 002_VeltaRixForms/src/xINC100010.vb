@@ -9,9 +9,7 @@ Imports System.Text
 Public Class xINC100010
     Dim InvertConfigInfo As CLS_InvertConfig_INFO
     Dim InvertConfigBAL As CLS_InvertConfig_BAL
-    Dim guardar As Boolean = True
     Dim PathFile As String
-    Dim IdProyect As Integer
     ''' <summary>
     ''' PathFile and the year list must exist before LoadConfig, which uses PathFile as the default
     ''' comprobante folder and sets the year value.
@@ -84,9 +82,9 @@ Public Class xINC100010
         Try
             Dim control As ButtonEdit = DirectCast(sender, ButtonEdit)
             ' All three folder buttons keep the old text when the dialog is cancelled.
-            Dim path As New FolderBrowserDialog
-            If path.ShowDialog() = DialogResult.OK Then
-                control.Text = path.SelectedPath
+            Dim dialog As New FolderBrowserDialog
+            If dialog.ShowDialog() = DialogResult.OK Then
+                control.Text = dialog.SelectedPath
             End If
 
         Catch ex As Exception
@@ -98,9 +96,9 @@ Public Class xINC100010
     Private Sub ButtonEditOut_ButtonClick(sender As Object, e As Controls.ButtonPressedEventArgs) Handles ButtonEditOut.ButtonClick
         Try
             Dim control As ButtonEdit = DirectCast(sender, ButtonEdit)
-            Dim path As New FolderBrowserDialog
-            If path.ShowDialog() = DialogResult.OK Then
-                control.Text = path.SelectedPath
+            Dim dialog As New FolderBrowserDialog
+            If dialog.ShowDialog() = DialogResult.OK Then
+                control.Text = dialog.SelectedPath
             End If
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(String.Format("ButtonEditOut_ButtonClick:{0}", ex.Message))
@@ -111,9 +109,9 @@ Public Class xINC100010
     Private Sub ButtonEditPathComprobante_ButtonClick(sender As Object, e As Controls.ButtonPressedEventArgs) Handles ButtonEditPathComprobante.ButtonClick
         Try
             Dim control As ButtonEdit = DirectCast(sender, ButtonEdit)
-            Dim path As New FolderBrowserDialog
-            If path.ShowDialog() = DialogResult.OK Then
-                control.Text = path.SelectedPath
+            Dim dialog As New FolderBrowserDialog
+            If dialog.ShowDialog() = DialogResult.OK Then
+                control.Text = dialog.SelectedPath
             End If
 
         Catch ex As Exception
@@ -182,7 +180,7 @@ Public Class xINC100010
             If Me.Valida(ComboBoxEditOrigin.Text) Then
                 InvertConfigInfo.ProcessAutomatic = CheckEditProcessAutomatic.Checked
                 If CheckEditProcessAutomatic.Checked Then
-                    InvertConfigInfo.processMonth = If(RadioGroupMonth.SelectedIndex = 0, 0, Now.Month)
+                    InvertConfigInfo.ProcessMonth = If(RadioGroupMonth.SelectedIndex = 0, 0, Now.Month)
                     ' With a numeric combo text this equals the chosen year: for 2021 with the
                     ' current year 2024, 2024 - (2024 - 2021) = 2021. It relies on implicit
                     ' string-to-number conversion.
@@ -204,8 +202,8 @@ Public Class xINC100010
                     End If
 
                 End If
-                ' Must run before the With block, because MoveFile is read from CheckEditMove at
-                ' 825.
+                ' Must run before the With block, because MoveFile is read from CheckEditMove
+                ' there.
                 If Not ComboBoxEditOrigin.Text.Equals("XML") Then
                     InvertConfigInfo.IdProject = ButtonEditIdProyect.Text
                     CheckEditMove.Checked = False
@@ -223,7 +221,7 @@ Public Class xINC100010
                 End With
 
                 ' The returned Id is kept, so a later save from this form takes the saved-record
-                ' path at 809.
+                ' branch (Id <> 0) above.
                 InvertConfigInfo.Id = InvertConfigBAL.Save(InvertConfigInfo)
 
                 System.Windows.Forms.MessageBox.Show("Registro con éxito", "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
@@ -403,7 +401,7 @@ Public Class xINC100010
                     ' count as no project.
                     If Not String.IsNullOrEmpty(ButtonEditIdProyect.Text) AndAlso ButtonEditIdProyect.Text <> "Ingrese un proyecto" AndAlso ButtonEditIdProyect.Text <> "Debe de ingresa un proyecto" Then
                         Dim gmaestra As New CLS_gMaestra_BAL
-                        Dim dtMaestro As New DataTable
+                        Dim dtMaestro As DataTable
                         Dim Existe As Boolean = False
                         ' Non-numeric project text makes Convert.ToInt32 throw. The Catch then
                         ' shows the message and returns False.
@@ -423,7 +421,6 @@ Public Class xINC100010
                             Throw New Exception(String.Format("{0} No se encuentra instalado en el proyecto.", tipo))
 
                         End If
-                        guardar = True
                     Else
                         Throw New Exception(String.Format(" Ingrese un Proyecto."))
                     End If
@@ -440,7 +437,6 @@ Public Class xINC100010
 
     Sub ListYear()
         Try
-            Dim Years(5) As Integer
             ' Six entries, newest first: for the current year Y, Y down to Y - 5.
             For i As Integer = 0 To 5
                 ComboBoxEditYear.Properties.Items.Add(Now.Year - i)
@@ -512,7 +508,7 @@ Public Class xINC100010
             RadioGroupMonth.Properties.Items.First(Function(x) x.Description = "Mes actual").Enabled = True
             ' "Mes actual" is preselected only if the stored month is the current month. A month
             ' saved earlier falls back to all months.
-            RadioGroupMonth.SelectedIndex = If(InvertConfigInfo.processMonth = Now.Month, 1, 0)
+            RadioGroupMonth.SelectedIndex = If(InvertConfigInfo.ProcessMonth = Now.Month, 1, 0)
         Else
             RadioGroupMonth.Properties.Items.First(Function(x) x.Description = "Mes actual").Enabled = False
             RadioGroupMonth.SelectedIndex = 0

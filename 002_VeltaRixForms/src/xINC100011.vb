@@ -7,11 +7,8 @@ Public Class xINC100011
     '/* Fields
     '/*----------------------------------------------------------------------------	
 
-    Private SelectProject As CoreFoundation.PRILAZA_NET.EntityObjects.CLS_ProjectInfo
-    Private ListProjects As List(Of CoreFoundation.PRILAZA_NET.EntityObjects.CLS_ProjectInfo)
     Private InvertConfigInfo As GarreVel.EntityObjects.CLS_InvertConfig_INFO
     Private InvertConfigBAL As GarreVel.BusinessLayer.CLS_InvertConfig_BAL
-    Dim guardar As Boolean = True
     '/*----------------------------------------------------------------------------
     '/* Constructor
     '/*----------------------------------------------------------------------------	
@@ -20,7 +17,7 @@ Public Class xINC100011
         InitializeComponent
     End Sub
 
-    Private Sub xINC100010_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub xINC100011_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The BAL must exist before LoadConfig, which reads the saved configuration through it.
         Me.InvertConfigBAL = New GarreVel.BusinessLayer.CLS_InvertConfig_BAL
         LoadConfig()
@@ -87,9 +84,9 @@ Public Class xINC100011
     Private Sub CheckEditMove_CheckedChanged(sender As Object, e As EventArgs) Handles CheckEditMove.CheckedChanged
         Try
 
-            Dim guayar As DevExpress.XtraEditors.CheckEdit = DirectCast(sender, DevExpress.XtraEditors.CheckEdit)
+            Dim checkEdit As DevExpress.XtraEditors.CheckEdit = DirectCast(sender, DevExpress.XtraEditors.CheckEdit)
             ' The output folder is editable only while files are moved.
-            If Not guayar.Checked Then
+            If Not checkEdit.Checked Then
                 ButtonEditOut.Enabled = False
             Else
                 ButtonEditOut.Enabled = True
@@ -184,17 +181,16 @@ Public Class xINC100011
             If String.IsNullOrEmpty(tipo) Then
                 Throw New Exception("El Tipo Origen no debe estar vacio.")
             End If
-            Dim datos As String = tipo.ToUpper
-            Select Case datos
+            Select Case tipo.ToUpper
                 Case "XML"
-                    Dim ex As New Text.StringBuilder
+                    Dim mensaje As New Text.StringBuilder
                     Dim DirBusqueda As String
                     ' With no TipoDir, DirBusqueda stays unset and the branch below checks the
                     ' input folder and, when moving files, the output folder.
                     If String.IsNullOrEmpty(TipoDir) Then
                         TipoDir = " entrada o salida"
                     End If
-                    ex.AppendFormat("La ruta de {0} no existe.", TipoDir)
+                    mensaje.AppendFormat("La ruta de {0} no existe.", TipoDir)
                     If TipoDir = "entrada" Then
                         DirBusqueda = ButtonEditIn.Text
                     End If
@@ -229,7 +225,7 @@ Public Class xINC100011
                         ' With a non-blank folder for the given TipoDir, only that folder's
                         ' existence is checked; the other one is not.
                         If Dir(DirBusqueda, FileAttribute.Directory) = "" Then
-                            Throw New Exception(ex.ToString)
+                            Throw New Exception(mensaje.ToString)
                         End If
 
                         Exit Select
@@ -239,7 +235,7 @@ Public Class xINC100011
                     ' Any origin other than XML is a satellite system and needs a project id.
                     If Not String.IsNullOrEmpty(TextEditProyect.Text) Then
                         Dim bal As New GarreVel.BusinessLayer.CLS_gMaestra_BAL
-                        Dim tbgMaestra As New DataTable
+                        Dim tbgMaestra As DataTable
                         Dim isExist As Boolean = False
                         tbgMaestra = bal.Satelites(TextEditProyect.Text)
 
@@ -256,7 +252,6 @@ Public Class xINC100011
                         If Not isExist Then
                             Throw New Exception(tipo + " No se encuentra instalado en el proyecto.")
                         End If
-                        guardar = True
                     Else
                         Throw New Exception(" Seleccione un Proyecto.")
                     End If
@@ -273,7 +268,7 @@ Public Class xINC100011
     Private Sub ComboBoxEditOrigin_Properties_Leave(sender As Object, e As EventArgs) Handles ComboBoxEditOrigin.Properties.Leave
     End Sub
 
-    Private Sub ComboBoxEditProject_Properties_Leave(sender As Object, e As EventArgs) Handles TextEditProyect.Properties.Leave
+    Private Sub TextEditProyect_Properties_Leave(sender As Object, e As EventArgs) Handles TextEditProyect.Properties.Leave
         ' Leaving the project field checks that the selected origin is installed in that project.
         ' The result is ignored; only the message matters.
         Valida(ComboBoxEditOrigin.Text)

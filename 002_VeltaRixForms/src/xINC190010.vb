@@ -12,8 +12,7 @@ Public Class xINC190010
     Inherits eBookGeneralRibbonForm
     'OBJETOS DE NEGOCIO
     Dim ProfileUserBAL As CLS_ProfileUser_BAL
-    Dim EmpresaBall As CLS_DatosEmpresasBAL
-    Dim ConceptosVSBAL As CLS_VISORSATNOMINA_BAL
+    Dim EmpresaBAL As CLS_DatosEmpresasBAL
     'VARIABLES
     Dim CallBack As CLS_BackgroundCallBack
     Dim Splash As CTRL_LoadingSplash
@@ -56,8 +55,7 @@ Public Class xINC190010
             Splash = New CTRL_LoadingSplash(Me, CTRL_LoadingSplash.eLoadingType.Simple, DevExpress.Utils.HorzAlignment.Default)
 
             ProfileUserBAL = New CLS_ProfileUser_BAL
-            EmpresaBall = New CLS_DatosEmpresasBAL
-            ConceptosVSBAL = New CLS_VISORSATNOMINA_BAL
+            EmpresaBAL = New CLS_DatosEmpresasBAL
 
             ' This default only lasts when there are no companies. Otherwise LoadEmpresas selects
             ' the first company, which reloads the year list from its imports.
@@ -73,8 +71,6 @@ Public Class xINC190010
         Try
             Dim FY As String
             Dim IDEmpresa As String = String.Empty
-            Dim txtFY As String = String.Empty
-            Dim txtIDEmpresa As String = String.Empty
             FY = ComboBoxEditYear.Text
             IDEmpresa = ComboBoxEditBusiness.Text
             ' Takes the text before the first hyphen, which relies on the "{0} - {1}" item format
@@ -82,7 +78,7 @@ Public Class xINC190010
             ' short here.
             Dim cve153 As String = IDEmpresa.Split("-")(0).Trim
             Dim ConceptosVSBAL As New CLS_VISORSATNOMINA_BAL
-            Dim Empresa As CLS_DatosEmpresasInfo = EmpresaBall.GetEntity(cve153)
+            Dim Empresa As CLS_DatosEmpresasInfo = EmpresaBAL.GetEntity(cve153)
 
             ' The lambda captures this click's company and year, so the run keeps them even if the
             ' combos change while it works. Progress comes back only through CallBack events. Both
@@ -127,14 +123,14 @@ Public Class xINC190010
 
             IDEmpresa = ComboBoxEditBusiness.Text
             Dim cve153 As String = IDEmpresa.Split("-")(0).Trim
-            Empresa = EmpresaBall.GetEntity(cve153)
+            Empresa = EmpresaBAL.GetEntity(cve153)
             Dim ReciboNomina As New CLS_ReciboNomina_BAL
 
-            Dim seriers As DataTable = ReciboNomina.GetYearImport(Empresa.RFC)
+            Dim dtAnios As DataTable = ReciboNomina.GetYearImport(Empresa.RFC)
 
             ComboBoxEditYear.Properties.Items.Clear()
-            If seriers.Rows.Count > 0 Then
-                For Each drS As DataRow In seriers.Rows
+            If dtAnios.Rows.Count > 0 Then
+                For Each drS As DataRow In dtAnios.Rows
                     ComboBoxEditYear.Properties.Items.Add(drS!Anio)
                 Next
             Else

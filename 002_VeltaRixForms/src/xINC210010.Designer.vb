@@ -24,7 +24,7 @@ Partial Class xINC210010
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(xINC210010))
         Me.LayoutControl1 = New DevExpress.XtraLayout.LayoutControl()
-        Me.TextEditIRS = New DevExpress.XtraEditors.TextEdit()
+        Me.TextEditISR = New DevExpress.XtraEditors.TextEdit()
         Me.TextEditTotal1 = New DevExpress.XtraEditors.TextEdit()
         Me.TextEditNumTrab = New DevExpress.XtraEditors.TextEdit()
         Me.TextEditTotal = New DevExpress.XtraEditors.TextEdit()
@@ -48,7 +48,7 @@ Partial Class xINC210010
         CType(Me.RepositoryItemProgressBar1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.LayoutControl1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.LayoutControl1.SuspendLayout()
-        CType(Me.TextEditIRS.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TextEditISR.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TextEditTotal1.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TextEditNumTrab.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TextEditTotal.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -88,7 +88,7 @@ Partial Class xINC210010
         '
         'LayoutControl1
         '
-        Me.LayoutControl1.Controls.Add(Me.TextEditIRS)
+        Me.LayoutControl1.Controls.Add(Me.TextEditISR)
         Me.LayoutControl1.Controls.Add(Me.TextEditTotal1)
         Me.LayoutControl1.Controls.Add(Me.TextEditNumTrab)
         Me.LayoutControl1.Controls.Add(Me.TextEditTotal)
@@ -103,17 +103,17 @@ Partial Class xINC210010
         Me.LayoutControl1.TabIndex = 0
         Me.LayoutControl1.Text = "LayoutControl1"
         '
-        'TextEditIRS
+        'TextEditISR
         '
-        Me.TextEditIRS.Enabled = False
-        Me.TextEditIRS.Location = New System.Drawing.Point(497, 60)
-        Me.TextEditIRS.MenuManager = Me.RibbonControl
-        Me.TextEditIRS.Name = "TextEditIRS"
-        Me.TextEditIRS.Properties.DisplayFormat.FormatString = "{0:c2}"
-        Me.TextEditIRS.Properties.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
-        Me.TextEditIRS.Size = New System.Drawing.Size(269, 20)
-        Me.TextEditIRS.StyleController = Me.LayoutControl1
-        Me.TextEditIRS.TabIndex = 9
+        Me.TextEditISR.Enabled = False
+        Me.TextEditISR.Location = New System.Drawing.Point(497, 60)
+        Me.TextEditISR.MenuManager = Me.RibbonControl
+        Me.TextEditISR.Name = "TextEditISR"
+        Me.TextEditISR.Properties.DisplayFormat.FormatString = "{0:c2}"
+        Me.TextEditISR.Properties.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
+        Me.TextEditISR.Size = New System.Drawing.Size(269, 20)
+        Me.TextEditISR.StyleController = Me.LayoutControl1
+        Me.TextEditISR.TabIndex = 9
         '
         'TextEditTotal1
         '
@@ -225,7 +225,7 @@ Partial Class xINC210010
         '
         'LayoutControlItem6
         '
-        Me.LayoutControlItem6.Control = Me.TextEditIRS
+        Me.LayoutControlItem6.Control = Me.TextEditISR
         Me.LayoutControlItem6.Location = New System.Drawing.Point(379, 48)
         Me.LayoutControlItem6.Name = "LayoutControlItem6"
         Me.LayoutControlItem6.Size = New System.Drawing.Size(379, 24)
@@ -273,7 +273,7 @@ Partial Class xINC210010
         CType(Me.RepositoryItemProgressBar1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.LayoutControl1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.LayoutControl1.ResumeLayout(False)
-        CType(Me.TextEditIRS.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TextEditISR.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TextEditTotal1.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TextEditNumTrab.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TextEditTotal.Properties, System.ComponentModel.ISupportInitialize).EndInit()
@@ -293,7 +293,7 @@ Partial Class xINC210010
     End Sub
     Friend WithEvents LayoutControl1 As DevExpress.XtraLayout.LayoutControl
     Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
-    Friend WithEvents TextEditIRS As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TextEditISR As DevExpress.XtraEditors.TextEdit
     Friend WithEvents TextEditTotal1 As DevExpress.XtraEditors.TextEdit
     Friend WithEvents TextEditNumTrab As DevExpress.XtraEditors.TextEdit
     Friend WithEvents TextEditTotal As DevExpress.XtraEditors.TextEdit

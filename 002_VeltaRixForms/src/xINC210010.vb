@@ -6,10 +6,9 @@ Imports System.Threading
 ''' </summary>
 Public Class xINC210010
     Dim ProfileUserBAL As GarreVel.BusinessLayer.CLS_ProfileUser_BAL
-    Dim EmpresaBall As GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
+    Dim EmpresaBAL As GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
     Dim Empresa As GarreVel.EntityObjects.CLS_DatosEmpresasInfo
     Dim VisorNominaBLL As GarreVel.BusinessLayer.CLS_VISORSATNOMINA_BAL
-    Dim DataTa As DataTable
     Dim CallBack As NASA.PROCNASA.BackgroundTask.CLS_BackgroundCallBack
     Dim Splash As NASA.PROCNASA.Controls.CTRL_LoadingSplash
     ''' <summary>
@@ -65,7 +64,7 @@ Public Class xINC210010
     Private Sub xINC210010_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             Me.ProfileUserBAL = New GarreVel.BusinessLayer.CLS_ProfileUser_BAL
-            Me.EmpresaBall = New GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
+            Me.EmpresaBAL = New GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
             Me.VisorNominaBLL = New GarreVel.BusinessLayer.CLS_VISORSATNOMINA_BAL
             Me.CallBack = New NASA.PROCNASA.BackgroundTask.CLS_BackgroundCallBack
             ' Must be attached before any query runs, or the INIT and LOADDATA steps go unhandled.
@@ -96,7 +95,7 @@ Public Class xINC210010
             ' The first segment of "key - name" is the company key.
             dEmpresa = Empresa.Split("-"c)
             Bussines = dEmpresa(0).Trim
-            Dim EmpresaInfo As GarreVel.EntityObjects.CLS_DatosEmpresasInfo = Me.EmpresaBall.GetEntity(Bussines)
+            Dim EmpresaInfo As GarreVel.EntityObjects.CLS_DatosEmpresasInfo = Me.EmpresaBAL.GetEntity(Bussines)
             ' The RFC and year are read here on the UI thread and captured by the lambda.
             RFC = EmpresaInfo.RFC
             Me.CallBack.RunMethod(New Thread(Sub() Me.LoadData(RFC, Periodo)))
@@ -131,7 +130,7 @@ Public Class xINC210010
                             Me.TextEditTotal.Text = item.Value
                         End If
                         If item.Key = "ISR" Then
-                            Me.TextEditIRS.Text = item.Value
+                            Me.TextEditISR.Text = item.Value
                         End If
                     Next
 
@@ -155,7 +154,7 @@ Public Class xINC210010
             Empresa = Me.ComboBoxEditBusiness.Text
             dEmpresa = Empresa.Split("-"c)
             Bussines = dEmpresa(0).Trim
-            Me.Empresa = Me.EmpresaBall.GetEntity(Bussines)
+            Me.Empresa = Me.EmpresaBAL.GetEntity(Bussines)
             Dim rbll = New GarreVel.BusinessLayer.CLS_ReciboNomina_BAL
             Dim dtPeriodo As DataTable = rbll.GetYearImport(Me.Empresa.RFC)
             ' Cleared first so the previous company's years do not remain.

@@ -57,10 +57,8 @@ Public Class xINC240010
             CallBack = New CLS_BackgroundCallBack()
             AddHandler CallBack.GralCallBack, AddressOf CallBack_GralCallBack
             Splash = New CTRL_LoadingSplash(Me, CTRL_LoadingSplash.eLoadingType.Default, DevExpress.Utils.HorzAlignment.Default)
-            Dim Cntr As Integer
-            Cntr = 0
             ' Proceso and Clave must hold integer text, since CInt converts them.
-            CallBack.RunMethod(New Thread(Sub() VisorBAL.GetDetalleVisorNomina(CallBack, _RFC, CInt(_Proceso), CInt(_Clave))))
+            CallBack.RunMethod(New Thread(Sub() VisorBAL.GetDetalleVisorNomina(CallBack, RFC, CInt(Proceso), CInt(Clave))))
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

@@ -4,11 +4,9 @@
 ''' </summary>
 Public Class xINC250010
     Private ProfileUserBAL As GarreVel.BusinessLayer.CLS_ProfileUser_BAL
-    Private EmpresaBall As GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
-    Private ReporteNominaBall As GarreVel.BusinessLayer.CLS_ReporteNominaBAL
+    Private EmpresaBAL As GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
     Private CallBack As NASA.PROCNASA.BackgroundTask.CLS_BackgroundCallBack
     Private Splash As NASA.PROCNASA.Controls.CTRL_LoadingSplash
-    Private DataTa As DataTable
 
 
     Private Sub CallBack_GralCallBack(ByVal sender As Object, ByVal e As NASA.PROCNASA.BackgroundTask.CLS_BackgroundResponse)
@@ -40,12 +38,12 @@ Public Class xINC250010
     End Sub
 
     Private Sub LoadBusiness()
-        Dim DataTa As DataTable
+        Dim dtEmpresas As DataTable
         Try
-            DataTa = ProfileUserBAL.GetBusiness(NASA.PROCNASA.GLOBAL.gUsuario.Login)
+            dtEmpresas = ProfileUserBAL.GetBusiness(NASA.PROCNASA.GLOBAL.gUsuario.Login)
             ' With no companies the list stays empty and no year list is loaded.
-            If DataTa.Rows.Count > 0 Then
-                For Each dr As DataRow In DataTa.Rows
+            If dtEmpresas.Rows.Count > 0 Then
+                For Each dr As DataRow In dtEmpresas.Rows
                     ComboBoxEditBusiness.Properties.Items.Add($"{dr("cve153")} - {dr("txt204")}")
                 Next
                 ' Setting the index raises ComboBoxEditBusiness_SelectedValueChanged, which fills
@@ -63,22 +61,21 @@ Public Class xINC250010
             Dim Business As String = String.Empty
             Dim Business2() As String
             Dim RFC As String = String.Empty
-            Dim Type As String = String.Empty
             Dim EmpresaInfo As GarreVel.EntityObjects.CLS_DatosEmpresasInfo
-            Dim ReportBall As GarreVel.BusinessLayer.CLS_ReporteNominaBAL
+            Dim ReporteNominaBAL As GarreVel.BusinessLayer.CLS_ReporteNominaBAL
 
             Year = CInt(ComboBoxEditProcessYear.Text)
             Business = ComboBoxEditBusiness.Text
             'Obtenes Id Empresa
             Business2 = Business.Split("-")
             RFC = Business2(0).Trim
-            EmpresaInfo = EmpresaBall.GetEntity(RFC)
+            EmpresaInfo = EmpresaBAL.GetEntity(RFC)
             RFC = EmpresaInfo.RFC
 
-            ReportBall = New GarreVel.BusinessLayer.CLS_ReporteNominaBAL
+            ReporteNominaBAL = New GarreVel.BusinessLayer.CLS_ReporteNominaBAL
             ' The query runs on its own thread, and its results come back only through
             ' CallBack_GralCallBack, one step at a time.
-            CallBack.RunMethod(New System.Threading.Thread(Sub() ReportBall.GetImportCatalog(CallBack, RFC, Year)))
+            CallBack.RunMethod(New System.Threading.Thread(Sub() ReporteNominaBAL.GetImportCatalog(CallBack, RFC, Year)))
 
         Catch ex As Exception
             MessageBox.Show($"GetData:{ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -91,13 +88,12 @@ Public Class xINC250010
             FormNameBarStaticItem.Caption = Name
 
             ProfileUserBAL = New GarreVel.BusinessLayer.CLS_ProfileUser_BAL
-            EmpresaBall = New GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
-            ReporteNominaBall = New GarreVel.BusinessLayer.CLS_ReporteNominaBAL
+            EmpresaBAL = New GarreVel.BusinessLayer.CLS_DatosEmpresasBAL
             CallBack = New NASA.PROCNASA.BackgroundTask.CLS_BackgroundCallBack
             AddHandler CallBack.GralCallBack, AddressOf CallBack_GralCallBack
             'Splash de carga
             Splash = New NASA.PROCNASA.Controls.CTRL_LoadingSplash(Me, NASA.PROCNASA.Controls.CTRL_LoadingSplash.eLoadingType.AutoLoading, DevExpress.Utils.HorzAlignment.Default)
-            ' EmpresaBall must already exist here, because LoadBusiness selects the first company
+            ' EmpresaBAL must already exist here, because LoadBusiness selects the first company
             ' and that handler looks it up.
             LoadBusiness()
         Catch ex As Exception
@@ -105,7 +101,7 @@ Public Class xINC250010
         End Try
     End Sub
 
-    Private Sub BarButtonItem2_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemVerify.ItemClick
+    Private Sub BarButtonItemVerify_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemVerify.ItemClick
         GetData()
     End Sub
 
@@ -159,12 +155,11 @@ Public Class xINC250010
             Dim ReciboNomina_BAL As GarreVel.BusinessLayer.CLS_ReciboNomina_BAL
             Dim DTanio As DataTable
 
-            EmpresaInfo = New GarreVel.EntityObjects.CLS_DatosEmpresasInfo
             Business = ComboBoxEditBusiness.Text
             ' Same RFC parsing as GetData, relying on the item format built in LoadBusiness.
             Business2 = Business.Split("-")
             RFC = Business2(0).Trim
-            EmpresaInfo = EmpresaBall.GetEntity(RFC)
+            EmpresaInfo = EmpresaBAL.GetEntity(RFC)
             ReciboNomina_BAL = New GarreVel.BusinessLayer.CLS_ReciboNomina_BAL
             DTanio = ReciboNomina_BAL.GetYearImport(EmpresaInfo.RFC)
             ' Clearing first keeps years from the previously selected company out of the list.

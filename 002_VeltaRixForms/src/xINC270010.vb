@@ -14,12 +14,11 @@ Public Class xINC270010
 
     Private TempGridCheckMarksSelection As NASA.CONSOFT.WinForms.Common.GridCheckBoxRowSelector
     Private ProfileUserBAL As CLS_ProfileUser_BAL
-    Private EmpresaBall As CLS_DatosEmpresasBAL
-    Private SubsidioEmpleadoBall As CLS_EmpleadosSubsidio_BAL
+    Private EmpresaBAL As CLS_DatosEmpresasBAL
+    Private SubsidioEmpleadoBAL As CLS_EmpleadosSubsidio_BAL
 
     Private CallBack As CLS_BackgroundCallBack
     Private Splash As CTRL_LoadingSplash
-    Dim DataTa As DataTable
 
     ''' <summary>
     ''' Background progress arrives as a step name. INIT clears the grid, LOADDATA binds the rows
@@ -55,9 +54,9 @@ Public Class xINC270010
     Private Sub LoadBusiness()
 
         Try
-            Dim oTableEMrp = ProfileUserBAL.GetBusiness(NASA.PROCNASA.GLOBAL.gUsuario.Login)
-            If oTableEMrp.Rows.Count > 0 Then
-                For Each drv As DataRow In oTableEMrp.Rows
+            Dim dtEmpresas = ProfileUserBAL.GetBusiness(NASA.PROCNASA.GLOBAL.gUsuario.Login)
+            If dtEmpresas.Rows.Count > 0 Then
+                For Each drv As DataRow In dtEmpresas.Rows
                     ' GetData splits this text on "-" and uses the first piece as the company key,
                     ' so the key itself must not contain a dash.
                     ComboBoxEditBusiness.Properties.Items.Add($"{drv("cve153")} - {drv("txt204")}")
@@ -78,7 +77,6 @@ Public Class xINC270010
             Dim texto = String.Empty
             Dim listadoid() As String = {}
             Dim id = String.Empty
-            Dim Auth = String.Empty
 
             Year = ComboBoxEditYear.Text
             texto = ComboBoxEditBusiness.Text
@@ -86,13 +84,13 @@ Public Class xINC270010
             ' "A01".
             listadoid = texto.Split("-"c)
             id = listadoid(0).Trim
-            Dim rfc = EmpresaBall.GetEntity(id).RFC
+            Dim rfc = EmpresaBAL.GetEntity(id).RFC
 
-            SubsidioEmpleadoBall = New CLS_EmpleadosSubsidio_BAL
+            SubsidioEmpleadoBAL = New CLS_EmpleadosSubsidio_BAL
 
             ' The query runs on its own thread and returns nothing here. Rows only reach the grid
             ' through the LOADDATA step of CallBack_GralCallBack.
-            CallBack.RunMethod(New Threading.Thread(Sub() SubsidioEmpleadoBall.GetImportSubsidio(CallBack, rfc, Year)))
+            CallBack.RunMethod(New Threading.Thread(Sub() SubsidioEmpleadoBAL.GetImportSubsidio(CallBack, rfc, Year)))
         Catch ex As Exception
             MessageBox.Show($"GetData:{ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -103,8 +101,8 @@ Public Class xINC270010
         Try
             FormNameBarStaticItem.Caption = Me.Name
             ProfileUserBAL = New CLS_ProfileUser_BAL
-            EmpresaBall = New CLS_DatosEmpresasBAL
-            SubsidioEmpleadoBall = New CLS_EmpleadosSubsidio_BAL
+            EmpresaBAL = New CLS_DatosEmpresasBAL
+            SubsidioEmpleadoBAL = New CLS_EmpleadosSubsidio_BAL
             CallBack = New CLS_BackgroundCallBack
             AddHandler CallBack.GralCallBack, AddressOf CallBack_GralCallBack
             Splash = New CTRL_LoadingSplash(Me, CTRL_LoadingSplash.eLoadingType.Custom)
@@ -167,10 +165,10 @@ Public Class xINC270010
                         dt.Columns.Add("XML")
                         'Obtenemos la "fila" vacia de la tabla
                         Dim dr As DataRow = dt.NewRow()
-                        Dim BllSAP As New CLS_ReciboNomina_BAL
+                        Dim ReciboNominaBAL As New CLS_ReciboNomina_BAL
                         'Obtenemos nombre de la fila de la tabla
                         dr("UUID") = TempGridCheckMarksSelection.GetSelectedRow(0).Row("UUID")
-                        dr("XML") = BllSAP.GetXMLRecibo(CStr(TempGridCheckMarksSelection.GetSelectedRow(0).Row("UUID")), 1)
+                        dr("XML") = ReciboNominaBAL.GetXMLRecibo(CStr(TempGridCheckMarksSelection.GetSelectedRow(0).Row("UUID")), 1)
                         'Agregamos una fila a la tabla.
                         dt.Rows.Add(dr)
                         If dt.Rows.Count > 0 Then

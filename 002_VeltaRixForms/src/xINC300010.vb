@@ -16,7 +16,6 @@ Public Class xINC300010
     Inherits eBookGeneralRibbonForm
 
 #Region "Variables"
-    Private gMaestraBAL As CLS_gMaestra_BAL
     Private CallBack As CLS_BackgroundCallBack
     ''' <summary>
     ''' Nothing makes this 0.
@@ -30,7 +29,7 @@ Public Class xINC300010
     Private MesActual As Object = False
     Private ValidateFecha As Object = False
     Private PathTemp As String = String.Empty
-    Private MeSiza As Size
+    Private FormSize As Size
     Private ConfigInvertINFO As CLS_InvertConfig_INFO
     Private ConfigInvertBAL As CLS_InvertConfig_BAL
     Private IdBitacora As Integer = -1
@@ -48,7 +47,7 @@ Public Class xINC300010
     Public Sub ShowForm()
         Show()
         WindowState = FormWindowState.Normal
-        Size = MeSiza
+        Size = FormSize
         Activate()
         Focus()
         NotifyIconImport.Visible = False
@@ -135,7 +134,7 @@ Public Class xINC300010
                 ' For a database origin set to the current year and month, only the first pass
                 ' sets MesActual and proceeds. ValidateMesActual is only ever set to True here, so
                 ' later passes cancel.
-                If Not ConfigInvertINFO.Origin.Equals("XML") AndAlso ConfigInvertINFO.ProcessYear = Now.Year AndAlso ConfigInvertINFO.processMonth = Now.Month Then
+                If Not ConfigInvertINFO.Origin.Equals("XML") AndAlso ConfigInvertINFO.ProcessYear = Now.Year AndAlso ConfigInvertINFO.ProcessMonth = Now.Month Then
                     If Not ValidateMesActual Then
                         MesActual = True
                         ValidateMesActual = True
@@ -182,12 +181,12 @@ Public Class xINC300010
                                     ' An empty year falls back to the current year. An empty or
                                     ' zero month falls back to January.
                                     BitacoraINFO.Anio = If(Not String.IsNullOrEmpty(ConfigInvertINFO.ProcessYear), ConfigInvertINFO.ProcessYear, Now.Year)
-                                    BitacoraINFO.Meses = If(Not String.IsNullOrEmpty(ConfigInvertINFO.processMonth) AndAlso ConfigInvertINFO.processMonth <> 0, ConfigInvertINFO.processMonth, 1)
+                                    BitacoraINFO.Meses = If(Not String.IsNullOrEmpty(ConfigInvertINFO.ProcessMonth) AndAlso ConfigInvertINFO.ProcessMonth <> 0, ConfigInvertINFO.ProcessMonth, 1)
                                     ValidateFecha = True
                                 Else
                                     MesTemp = BitacoraINFO.Meses
                                     'Se aumenta en un mes la importacion.
-                                    BitacoraINFO.Meses = Convert.ToInt32(BitacoraINFO.Meses) + 1
+                                    BitacoraINFO.Meses = BitacoraINFO.Meses + 1
                                 End If
                                 'Obtiene cuantas horas faltan para que sea las 00:00:00
                                 Dim Difference As TimeSpan
@@ -207,7 +206,7 @@ Public Class xINC300010
                                 'Si es importación terminada,actualizara el siguente mes a importar.
                                 If BitacoraINFO.Meses > 12 Then
                                     BitacoraINFO.Meses = 1
-                                    BitacoraINFO.Anio = Convert.ToInt32(BitacoraINFO.Anio) + 1
+                                    BitacoraINFO.Anio = BitacoraINFO.Anio + 1
                                 End If
                             End If
                             BitacoraINFO.Id = 0
@@ -226,7 +225,7 @@ Public Class xINC300010
                     If Not ConfigInvertINFO.Origin.Equals("XML") Then
                         BitacoraINFO.Idproyecto = ConfigInvertINFO.IdProject
                         BitacoraINFO.Anio = If(Not String.IsNullOrEmpty(ConfigInvertINFO.ProcessYear), ConfigInvertINFO.ProcessYear, Now.Year)
-                        BitacoraINFO.Meses = If(Not String.IsNullOrEmpty(ConfigInvertINFO.processMonth) AndAlso ConfigInvertINFO.processMonth <> 0, ConfigInvertINFO.processMonth, 1)
+                        BitacoraINFO.Meses = If(Not String.IsNullOrEmpty(ConfigInvertINFO.ProcessMonth) AndAlso ConfigInvertINFO.ProcessMonth <> 0, ConfigInvertINFO.ProcessMonth, 1)
                         ValidateFecha = False
                     End If
                 End If
@@ -301,16 +300,14 @@ Public Class xINC300010
                     ' cancellation then write to this same log row.
                     BitacoraINFO.Id = BitacoraBAL.Save(BitacoraINFO)
                     IdBitacora = BitacoraINFO.Id
-                    Dim TableBinnacle As DataTable = BitacoraBAL.GetBitacoraALL
-                    CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "LOADBITACORA", .TableValue = TableBinnacle})
+                    CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "LOADBITACORA", .TableValue = BitacoraBAL.GetBitacoraALL})
                     Dim gMaestraBAL As New CLS_gMaestra_BAL
                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "UPDATEROW", .MssgGral = "Consultando Recibos."})
                     gMaestraBAL.InitGetReceipt(CallBack, BitacoraINFO.Anio, BitacoraINFO.Meses, False)
                 Else
                     BitacoraINFO.Id = BitacoraBAL.Save(BitacoraINFO)
                     IdBitacora = BitacoraINFO.Id
-                    Dim TableBinnacle As DataTable = BitacoraBAL.GetBitacoraALL
-                    CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "LOADBITACORA", .TableValue = TableBinnacle})
+                    CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "LOADBITACORA", .TableValue = BitacoraBAL.GetBitacoraALL})
                     CallBack.FireEvent(New CLS_BackgroundResponseInfo With {.StepCustom = "UPDATEROW", .MssgGral = "Consultando Recibos."})
                     ImportNominaBLL.ImportXMl(CallBack)
                 End If
@@ -452,9 +449,8 @@ Public Class xINC300010
                     Me.GridControlImportAutomatic.DataSource = e.Response.TableValue
                     Me.GridControlImportAutomatic.RefreshDataSource()
                 Case "UPDATEROW"
-                    Dim MessageUpdateRow As String = e.Response.MssgGral
                     Me.GridViewImportAutomatic.FocusedRowHandle = FocusedRowHandle()
-                    Me.GridViewImportAutomatic.SetRowCellValue(FocusedRowHandle(), Me.GridViewImportAutomatic.Columns.ColumnByFieldName("Estatus"), MessageUpdateRow)
+                    Me.GridViewImportAutomatic.SetRowCellValue(FocusedRowHandle(), Me.GridViewImportAutomatic.Columns.ColumnByFieldName("Estatus"), e.Response.MssgGral)
                     Me.GridViewImportAutomatic.RefreshData()
                 Case "LOADDATA"
                     If e.Response.DictionaryList.Count > 0 Then
@@ -483,13 +479,12 @@ Public Class xINC300010
         If bEnableEvents Then
             ' Cleared while loading and restored in Finally.
             bEnableEvents = False
-            Dim Visibled As Boolean = False
+            Dim SinConfiguracion As Boolean = False
             Cursor = Cursors.WaitCursor
             SetProgramMessage("Obteniendo informacion inicial...")
             'Mostrar el nombre de esta ventana en la barra de desarrollo al pie de la ventana
             FormNameBarStaticItem.Caption = Name
             Try
-                gMaestraBAL = New CLS_gMaestra_BAL
                 ConfigInvertBAL = New CLS_InvertConfig_BAL
                 BitacoraBAL = New CLS_BitacoraImportacion_BAL
                 ImportNominaBAL = New CLS_ImportNomina_BAL
@@ -498,20 +493,20 @@ Public Class xINC300010
                 ' Without a configuration, or without automatic processing enabled, the message is
                 ' shown and the form closes in Finally.
                 If ConfigInvertINFO Is Nothing Then
-                    Visibled = True
+                    SinConfiguracion = True
                     Throw New Exception("Favor de agregar la configuración")
                 End If
                 If Not ConfigInvertINFO.ProcessAutomatic Then
-                    Visibled = True
+                    SinConfiguracion = True
                     Throw New Exception("Favor de configurar el proceso en automático")
                 End If
                 CallBack = New CLS_BackgroundCallBack
                 AddHandler CallBack.GralCallBack, AddressOf CallBack_GralCallBack
                 Me.GridControlImportAutomatic.DataSource = BitacoraBAL.GetBitacoraALL
                 ' Saved so ShowForm can restore the size after the form comes back from the tray.
-                MeSiza = Me.Size
+                FormSize = Me.Size
             Catch ex As Exception
-                If Visibled Then
+                If SinConfiguracion Then
                     MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     MessageBox.Show(String.Format("xINC300010_Load:{0}", ex.Message))
@@ -520,7 +515,7 @@ Public Class xINC300010
                 SetProgramMessage("")
                 bEnableEvents = True
                 Cursor = Cursors.Default
-                If Visibled Then
+                If SinConfiguracion Then
                     Me.Close()
                 End If
             End Try

@@ -12,13 +12,11 @@ Imports NASA.PROCNASA.Controls
 Public Class xINC310010
 #Region "Declaraciones"
     Private ProfileUserBAL As CLS_ProfileUser_BAL
-    Private EmpresaBall As CLS_DatosEmpresasBAL
-    Private ReporteNominaBall As CLS_ReporteNominaBAL
+    Private EmpresaBAL As CLS_DatosEmpresasBAL
     Private CallBack As CLS_BackgroundCallBack
     Private Splash As CTRL_LoadingSplash
-    Dim DataTa As DataTable
-    Dim cONFIGBAL As New CLS_InvertConfig_BAL()
-    Dim CONFIGinfo As CLS_InvertConfig_INFO
+    Dim ConfigBAL As New CLS_InvertConfig_BAL()
+    Dim ConfigInfo As CLS_InvertConfig_INFO
 #End Region
 
     Private Sub CallBack_GralCallBack(ByVal sender As Object, ByVal e As CLS_BackgroundResponse)
@@ -68,13 +66,12 @@ Public Class xINC310010
     Private Sub GetData()
         Try
             ' Text to Date conversion follows the current culture.
-            Dim StrStartDate As Date = DateEditStart.Text
-            Dim StrEndDate As Date = DateEditFin.Text
-            Dim StrViewBy As Integer = RadioGroupViewBy.SelectedIndex
+            Dim StartDate As Date = DateEditStart.Text
+            Dim EndDate As Date = DateEditFin.Text
+            Dim ViewBy As Integer = RadioGroupViewBy.SelectedIndex
             Dim StrBusiness As String = String.Empty
             Dim CodigosBusiness() As String
             Dim StrKeyBusiness As String = String.Empty
-            Dim StrDescBusiness As String = String.Empty
             'Nomnbre del Business
             StrBusiness = ComboBoxEditBusiness.Text
             'Rempla en todas las empresas y las separa
@@ -85,12 +82,12 @@ Public Class xINC310010
             Dim EmpresasInfo As CLS_DatosEmpresasInfo
             ' The key is the text before the first hyphen of the "code - name" item built in
             ' LoadBusiness, so a code must not contain a hyphen.
-            EmpresasInfo = EmpresaBall.GetEntity(StrKeyBusiness)
+            EmpresasInfo = EmpresaBAL.GetEntity(StrKeyBusiness)
             Dim RFC As String = EmpresasInfo.RFC
-            Dim LocBussiness As New CLS_ReporteNominaBAL()
+            Dim ReporteNominaBAL As New CLS_ReporteNominaBAL()
             ' Inputs are read from the controls on the UI thread before the worker starts. The
             ' worker reports back only through CallBack events.
-            CallBack.RunMethod(New Threading.Thread(Sub() LocBussiness.GetCatalogoSatORCatalogoN(CallBack, RFC, StrStartDate, StrEndDate, StrViewBy)))
+            CallBack.RunMethod(New Threading.Thread(Sub() ReporteNominaBAL.GetCatalogoSatORCatalogoN(CallBack, RFC, StartDate, EndDate, ViewBy)))
         Catch ex As Exception
             MessageBox.Show($"GetData:{ex.Message}", "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -102,12 +99,11 @@ Public Class xINC310010
         If bEnableEvents Then
             bEnableEvents = False
             Try
-                CONFIGinfo = cONFIGBAL.GetConfig()
+                ConfigInfo = ConfigBAL.GetConfig()
                 Me.Cursor = Cursors.WaitCursor
                 FormNameBarStaticItem.Caption = Me.Name
                 ProfileUserBAL = New CLS_ProfileUser_BAL()
-                EmpresaBall = New CLS_DatosEmpresasBAL()
-                ReporteNominaBall = New CLS_ReporteNominaBAL()
+                EmpresaBAL = New CLS_DatosEmpresasBAL()
                 CallBack = New CLS_BackgroundCallBack
                 AddHandler CallBack.GralCallBack, AddressOf CallBack_GralCallBack
                 Splash = New CTRL_LoadingSplash(Me)
@@ -132,7 +128,7 @@ Public Class xINC310010
     Public Sub CheckTypeImport()
         ' The payroll option is found by its caption, so renaming "Catalogo Nomina" in the
         ' designer makes First throw.
-        If CONFIGinfo.TypeImport.Equals("CATALOGOSAT") Then
+        If ConfigInfo.TypeImport.Equals("CATALOGOSAT") Then
             RadioGroupViewBy.Properties.Items.
                 First(Function(x) x.Description = "Catalogo Nomina").
                 Enabled = False

@@ -113,10 +113,10 @@ Namespace DataLayer
         Public Function Insert(ByVal EntityObject As EntityObjects.CLS_Acum_M_Zalbeno_INFO) As Integer
             Try
                 If EntityObject IsNot Nothing Then
-                    With CType(EntityObject, EntityObjects.CLS_Acum_M_Zalbeno_INFO)
+                    With EntityObject
 
                         Dim ListFields As New List(Of CLS_FieldValues)()
-                        With CType(EntityObject, EntityObjects.CLS_Acum_M_Zalbeno_INFO)
+                        With EntityObject
                             ListFields.Add(New CLS_FieldValues("CLAVE_TRABAJADOR", .ClaveTrabajador,
                                                                FieldType.Varchar))
                             ListFields.Add(New CLS_FieldValues("CLAVE_CONCEPTO", .ClaveConcepto, FieldType.Text))
@@ -158,10 +158,10 @@ Namespace DataLayer
         Public Function Update(ByVal EntityObject As EntityObjects.CLS_Acum_M_Zalbeno_INFO) As Integer
             Try
                 If EntityObject IsNot Nothing Then
-                    With CType(EntityObject, EntityObjects.CLS_Acum_M_Zalbeno_INFO)
+                    With EntityObject
 
                         Dim ListFields As New List(Of CLS_FieldValues)()
-                        With CType(EntityObject, EntityObjects.CLS_Acum_M_Zalbeno_INFO)
+                        With EntityObject
                             ListFields.Add(New CLS_FieldValues("CLAVE_TRABAJADOR", .ClaveTrabajador,
                                                                FieldType.Varchar))
                             ListFields.Add(New CLS_FieldValues("CLAVE_CONCEPTO", .ClaveConcepto, FieldType.Text))
